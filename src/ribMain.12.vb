@@ -7,7 +7,7 @@ Imports FenbeNix.Net
 Imports FenbeNix.DataMining.clsGlobals
 
 
-Public Class ribMain
+Partial Public Class ribMain
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
     ''' <summary>

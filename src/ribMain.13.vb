@@ -4,7 +4,7 @@ Imports P_Ex.Brararo.File_routines
 Imports Exception_Routines
 Imports P_Ex.Common.DotNet.Application.FileIO
 
-Public Class ribMain
+Partial Public Class ribMain
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
     Private Function GetGridData(ByVal intCols As Integer, ByVal intHeadingRow As Integer) As DataTable

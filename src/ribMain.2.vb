@@ -27,7 +27,7 @@ Partial Public Class ribMain
     ''' item can be picked again. A tag with no matching case leaves blnOK False, so only that reset
     ''' happens.
     ''' </summary>
-    Private Sub dUtilitiesSysAdmin_SelectionChanged(sender As Object, e As RibbonControlEventArgs)
+    Private Sub dUtilitiesSysAdmin_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddUtilitiesSysAdmin.SelectionChanged
         'DESCRIPTION:   Executes a menu item (via drop down), usually a form.
         '***************************************************************************************************
 
@@ -223,12 +223,64 @@ Partial Public Class ribMain
 
     End Sub
 
+    Private Sub ddUtilitiesSupport_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddUtilitiesSupport.SelectionChanged
+        Dim blnOK As Boolean
+
+        If ddUtilitiesSupport.SelectedItemIndex = 0 Then Exit Sub
+        mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+
+        Dim pclsParam As New clsFenbeNixDmControlParameters(gdl, gcDMRO,
+                                                       gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress,
+                                                       gcSS.DreamIsPSF, Globals.ThisAddIn.Application)
+
+        Select Case ddUtilitiesSupport.SelectedItem.Tag
+            Case "SUD_UWS"      'Unlock Worksheet
+                Globals.ThisAddIn.Application.ActiveSheet.Unprotect(ssStrings.ssEncryptionKey)
+                blnOK = True
+            Case "SUD_LWS"      'Lock Worksheet
+                Globals.ThisAddIn.Application.ActiveSheet.Protect(DrawingObjects:=True, Contents:=True, Scenarios:=True, Password:=ssStrings.ssEncryptionKey)
+                blnOK = True
+            Case "SUD_AHJ"
+                blnOK = clsFenbeNixDmMenus.Show_SUD_AHJ(pclsParam)
+            Case "SUD_SSU"
+                blnOK = clsFenbeNixDmMenus.Show_SUD_SSU(pclsParam)
+            Case "SUD_STI"
+                blnOK = clsFenbeNixDmMenus.Show_SUD_STI(pclsParam)
+            Case "SUD_PRP"
+                blnOK = clsFenbeNixDmMenus.Show_SUD_PRP(pclsParam)
+            Case "CDG_MTR"
+                blnOK = clsFenbeNixDmMenus.Show_CDG_MTR(pclsParam)
+            Case "CDG_UDR"
+                blnOK = clsFenbeNixDmMenus.Show_CDG_UDR(pclsParam)
+            Case "CDG_MRS"
+                blnOK = clsFenbeNixDmMenus.Show_CDG_MRS(pclsParam)
+            Case "CDG_MRB"
+                blnOK = clsFenbeNixDmMenus.Show_CDG_MRB(pclsParam)
+            Case "CDG_MRA"
+                blnOK = clsFenbeNixDmMenus.Show_CDG_MRA(pclsParam)
+            Case "CDG_MRR"
+                blnOK = clsFenbeNixDmMenus.Show_CDG_MRR(pclsParam)
+            Case "HTM_HLO"
+                blnOK = clsFenbeNixDmMenus.Show_HTM_HLO(pclsParam)
+        End Select
+
+        If blnOK Then
+            clsLogging.AddObjectAuditEntry(gdl, "U", CStr(ddUtilitiesSupport.SelectedItem.Tag), gdl.ErrorLogFile, False)
+            ssOpSysServices.ssBringWindowToFront("EXCEL")
+            mtabToActivate.RibbonUI.ActivateTab(mtabToActivate.ControlId.ToString)
+        End If
+
+        'Reset the Drop Down - Always the last Procedure call.
+        ddUtilitiesSupport.SelectedItemIndex = 0
+
+    End Sub
+
     ''' <summary>
     ''' Handles the Data drop down, for imports and updates. It follows the same rules as the System
     ''' Admin handler: index 0 exits, only a True blnOK is audited, and the drop down is always
     ''' reset. Here pclsParam always uses gcSS.DreamIsPSF, with no mblnMAM override.
     ''' </summary>
-    Private Sub ddUtilitiesData_SelectionChanged(sender As Object, e As RibbonControlEventArgs)
+    Private Sub ddUtilitiesData_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddUtilitiesData.SelectionChanged
         'DESCRIPTION:   Executes a menu item (via drop down), usually a form.
         '***************************************************************************************************
 
@@ -446,7 +498,7 @@ Partial Public Class ribMain
     ''' choice is audited, Excel is brought forward and the tab is reactivated. The drop down is
     ''' reset in every case except the index 0 exit.
     ''' </summary>
-    Private Sub ddOperations_SelectionChanged(sender As Object, e As RibbonControlEventArgs)
+    Private Sub ddOperations_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddOperations.SelectionChanged
         'DESCRIPTION:   Executes a menu item (via drop down), usually a form.
         '***************************************************************************************************
 
@@ -514,7 +566,7 @@ Partial Public Class ribMain
     ''' Handles the Analysis drop down, with the same flow as Operations: exit on index 0, audit
     ''' only on True, always reset.
     ''' </summary>
-    Private Sub ddAnalysis_SelectionChanged(sender As Object, e As RibbonControlEventArgs)
+    Private Sub ddAnalysis_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddAnalysis.SelectionChanged
         'DESCRIPTION:   Executes a menu item (via drop down), usually a form.
         '***************************************************************************************************
 
@@ -571,7 +623,7 @@ Partial Public Class ribMain
     ''' Handles the Items drop down, with the same flow as Operations. Each item usage choice is
     ''' audited under its own tag.
     ''' </summary>
-    Private Sub ddItems_SelectionChanged(sender As Object, e As RibbonControlEventArgs)
+    Private Sub ddItems_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddItems.SelectionChanged
         'DESCRIPTION:   Executes a menu item (via drop down), usually a form.
         '***************************************************************************************************
 
@@ -624,7 +676,7 @@ Partial Public Class ribMain
     ''' Handles the Stock drop down, with the same flow as Operations. Every stock report choice is
     ''' audited with "R" when its menu returns True.
     ''' </summary>
-    Private Sub ddStock_SelectionChanged(sender As Object, e As RibbonControlEventArgs)
+    Private Sub ddStock_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddStock.SelectionChanged
         'DESCRIPTION:   Executes a menu item (via drop down), usually a form.
         '***************************************************************************************************
 

@@ -11,7 +11,7 @@ Partial Public Class ribMain
 
     Private mtabToActivate As RibbonTab '2025-01-06
 
-    Private Sub ddFinListings_SelectionChanged(sender As Object, e As RibbonControlEventArgs)
+    Private Sub ddFinListings_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddFinListings.SelectionChanged
 
         If ddFinListings.SelectedItemIndex = 0 Then
             Exit Sub 'happens when the ribbon is refreshed and the default item is activated
@@ -53,7 +53,7 @@ Partial Public Class ribMain
         ddFinListings.SelectedItemIndex = 0
     End Sub
 
-    Private Sub ddFinUtils_SelectionChanged(sender As Object, e As RibbonControlEventArgs)
+    Private Sub ddFinUtils_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddFinUtils.SelectionChanged
         If ddFinUtils.SelectedItemIndex = 0 Then
             Exit Sub 'happens when the ribbon is refreshed and the default item is activated
         End If
@@ -137,7 +137,7 @@ Partial Public Class ribMain
 
     End Sub
 
-    Private Sub btnSheetMenuDC_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub btnSheetMenuDC_Click(sender As Object, e As RibbonControlEventArgs) Handles btnSheetMenuDC.Click
         Dim intRow As Integer
         Dim intToggleWithColumn As Short
         Dim strTitle As String

@@ -12,7 +12,7 @@ Partial Public Class ribMain
 	''' Works out the lookup from the heading or page title and writes the chosen code into the
 	''' active cell.
 	''' </summary>
-	Private Sub btnSheetMenuLookup_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+	Private Sub btnSheetMenuLookup_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnSheetMenuLookup.Click
 		'bring up a lookup from the sheet ( or its workbook ).
 
 		Dim wbCurrent As Excel.Workbook
@@ -73,7 +73,7 @@ Partial Public Class ribMain
 			End Try
 		End With
 
-		With Globals.ThisAddIn.Application
+		With Globals.ThisAddIn.Application.ActiveWorkbook
 			Try
 				sModule = .CustomDocumentProperties("Module").value
 			Catch ex As Exception

@@ -10,7 +10,7 @@ Partial Public Class ribMain
     ''' import. ReportCode, HeadingRow and Using are required; if any is missing, a warning is shown
     ''' and nothing is imported.
     ''' </summary>
-    Private Sub btnSheetMenuImport_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub btnSheetMenuImport_Click(sender As Object, e As RibbonControlEventArgs) Handles btnSheetMenuImport.Click
         Dim lcStoryCode As String = ""
         Dim lnHeadingRow As Integer
         Dim lcUsing As String = ""

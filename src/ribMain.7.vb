@@ -14,7 +14,7 @@ Partial Public Class ribMain
     ''' action criteria and writes the sheet back with UpdateDatabaseFromExcel. An unknown code
     ''' shows a message and stops.
     ''' </summary>
-    Private Sub btnSheetMenuUpdate_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub btnSheetMenuUpdate_Click(sender As Object, e As RibbonControlEventArgs) Handles btnSheetMenuUpdate.Click
         Dim strReportCode As String = ""
         Dim strReportCodeSub As String = ""
         Dim intHeadingRow As Integer
@@ -302,7 +302,7 @@ Partial Public Class ribMain
     ''' Shows the standard finance journal form. Only if it reports success does the handler log an
     ''' audit entry, bring Excel forward, switch to the first ribbon tab and show the sheet menu.
     ''' </summary>
-    Private Sub btnDreamJournal_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub btnDreamJournal_Click(sender As Object, e As RibbonControlEventArgs) Handles btnDreamJournal.Click
 
         Dim blnWasOpenInExcel As Boolean = False
         Dim pdmrsStructure As clsFenbeNixDmReportStructure = Nothing
@@ -337,7 +337,7 @@ Partial Public Class ribMain
         End If
     End Sub
 
-    Private Sub btnDreamFuncs_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub btnDreamFuncs_Click(sender As Object, e As RibbonControlEventArgs) Handles btnDreamFuncs.Click
     End Sub
 
 End Class

@@ -127,6 +127,29 @@ Partial Public Class ribMain
         End If
     End Sub
 
+    Private Sub ribMain_Load(sender As Object, e As RibbonUIEventArgs) Handles MyBase.Load
+        SetGlobalVariables()
+        mstrUserName = GetDomainUserName()
+        SetupRibbonControls(False, False)
+        EnableRibbonFinanceControls(False, False)
+        SetUpAddIn()
+    End Sub
+
+    Private Sub chkIntegrated_Click(sender As Object, e As RibbonControlEventArgs) Handles chkIntegrated.Click
+        If chkIntegrated.Checked Then ebUsername.Text = ""
+        ebUsername.Enabled = Not chkIntegrated.Checked
+    End Sub
+
+    Private Sub chkAutoConnect_Click(sender As Object, e As RibbonControlEventArgs) Handles chkAutoConnect.Click
+        If chkAutoConnect.Checked Then gcDMIO.AutoConnect = "Y" Else gcDMIO.AutoConnect = "N"
+        gcDMIO.Save()
+    End Sub
+
+    Private Sub chkShowOrHideSheetMenu_Click(sender As Object, e As RibbonControlEventArgs) Handles chkShowOrHideSheetMenu.Click
+        If mblnSkipProcedure Then Exit Sub
+        ShowOrHideSheetMenu(chkShowOrHideSheetMenu.Checked)
+    End Sub
+
     Private Sub btnRestore_Click(sender As Object, e As RibbonControlEventArgs) Handles btnRestore.Click
         Call SetUpAddIn()
     End Sub

@@ -12,6 +12,14 @@ Partial Class ribMain
 
     End Sub
 
+    Public Sub New()
+        MyBase.New(Globals.Factory.GetRibbonFactory())
+        InitializeComponent()
+    End Sub
+
+    'Required by the Component Designer
+    Private components As System.ComponentModel.IContainer
+
     'Component overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

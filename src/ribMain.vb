@@ -61,5 +61,32 @@ Partial Public Class ribMain
     Friend WithEvents ddListings As Microsoft.Office.Tools.Ribbon.RibbonDropDown
     Friend WithEvents ddFinListings As Microsoft.Office.Tools.Ribbon.RibbonDropDown
     Friend WithEvents ddFinUtils As Microsoft.Office.Tools.Ribbon.RibbonDropDown
+    Friend WithEvents btnRestore As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnDisconnect As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnSheetMenuDC As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents btnSheetMenuUpdate As Microsoft.Office.Tools.Ribbon.RibbonButton
+    Friend WithEvents ddReplenishment As Microsoft.Office.Tools.Ribbon.RibbonDropDown
+    Friend WithEvents ddDKUtilities As Microsoft.Office.Tools.Ribbon.RibbonDropDown
+
+    Private mblnAdminGroup As Boolean
+    Private mblnAdminUser As Boolean
+    Private mblnConnectClicked As Boolean
+    Private mblnConnected As Boolean
+    Private mblnDMLicence As Boolean
+    Private mblnMAM As Boolean
+    Private mblnMulticompany As Boolean
+    Private mblnSkipProcedure As Boolean
+    Private mblnSupportUser As Boolean
+    Private mdtMenuPermissions As DataTable
+    Private mdtReportPermissions As DataTable
+    Private mdtReports As DataTable
+    Private mdtReportsInGroup As DataTable
+    Private mstrEditingWorkbook As String = ""
+    Private mstrPassword As String
+    Private mstrSystem As String = ""
+    Private mstrUserName As String = ""
+    Private mintUtilitySecurityGroupCount As Integer = 2
+    Private mintSecurityGroupCount As Integer = 9
+    Private mintFinanceSecurityGroupCount As Integer = 3
 
 End Class
