@@ -5,7 +5,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub HostLoadsTheAddInWithTheRibbonDisconnected()
-        Ui.Start()
+        Ui.Restart()
         Ui.Run(Sub()
                    Dim rib = FenbeNix.DataMining.Globals.Ribbons.ribMain
                    Assert.Same(rib, Ui.Host.Ribbons(0))

@@ -41,6 +41,15 @@ Public Module Ui
         Run(Sub() Host = ExcelHost.HostWindow.Launch(GetType(FenbeNix.DataMining.ThisAddIn).Assembly))
     End Sub
 
+    ''' <summary>Closes the stand-in Excel and starts it again with the add-in, as a person restarting Excel.</summary>
+    Public Sub Restart()
+        Start()
+        Run(Sub()
+                Host.Close()
+                Host = ExcelHost.HostWindow.Launch(GetType(FenbeNix.DataMining.ThisAddIn).Assembly)
+            End Sub)
+    End Sub
+
     ''' <summary>Runs an action on the UI thread and waits for it; its exception is rethrown here.</summary>
     Public Sub Run(action As Action)
         Dim failure As Exception = Nothing

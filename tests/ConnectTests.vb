@@ -1,0 +1,93 @@
+' Connect, Disconnect, Restore and auto-connect against the replacement database.
+Imports Xunit
+
+Public Class ConnectTests
+
+    <Fact>
+    Public Sub EntryChecksRefuseBeforeConnecting()
+        Ui.Start()
+        Dim cases = {({"", "pexdm", "x", "False"}, "server name"),
+                     ({"localhost", "", "x", "False"}, "database name"),
+                     ({"localhost", "pexdm", "", "False"}, "must enter a user name"),
+                     ({"localhost", "pexdm", "x", "True"}, "must not enter a user name")}
+        For Each c In cases
+            Ui.Run(Sub()
+                       Rib.ebServer.Text = c.Item1(0)
+                       Rib.ebDatabase.Text = c.Item1(1)
+                       Rib.chkIntegrated.Checked = CBool(c.Item1(3))
+                       Rib.ebUsername.Text = c.Item1(2)
+                   End Sub)
+            Ui.Seen.Clear()
+            Ui.Expect("OK")
+            Ui.Run(Sub() Rib.btnConnect.PerformClick())
+            Assert.Contains(c.Item2, String.Join(" ", Ui.Seen))
+            Assert.False(Rib.ddOperations.Enabled)
+        Next
+        Ui.Run(Sub() Rib.chkIntegrated.Checked = False)
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordIsRefusedAndRightOneFillsTheMenus()
+        Ui.Seen.Clear()
+        Connect(AdminUser, "wrong-password", thenAnswer:="OK")
+        Assert.Contains("Can't connect", String.Join(" ", Ui.Seen))
+        Assert.False(Rib.ddOperations.Enabled)
+
+        ConnectAsAdmin()
+        Assert.True(Rib.ddOperations.Enabled)
+        Assert.True(Rib.ddOperations.Items.Count > 1)
+        Assert.True(Rib.tabFinance.Visible)
+        Assert.Equal("P-Ex Reports", Rib.grpReportsTrader.Label)
+        Assert.True(Rib.btnDreamPost.Enabled)
+        Assert.Equal(0, Ui.Pending())
+    End Sub
+
+    <Fact>
+    Public Sub MenusFollowPermissionsAndLicence()
+        Connect(ClerkUser, ClerkPassword)
+        Dim tags = Function(dd As Microsoft.Office.Tools.Ribbon.RibbonDropDown) dd.Items.Select(Function(i) CStr(i.Tag)).ToList()
+        ' Reports that need the licence stay hidden: licences are refused here.
+        Dim licensed = CStr(Scalar("SELECT string_agg(report_code, ',') FROM dm_reports WHERE licence_reqd", "quavivik")).Split(","c)
+        For Each dd In {Rib.ddOperations, Rib.ddAnalysis, Rib.ddItems, Rib.ddStock, Rib.ddFinance, Rib.ddUtilitiesData}
+            Assert.Empty(tags(dd).Intersect(licensed))
+        Next
+        ' A plain user sees only the groups and reports granted to it.
+        Assert.False(Rib.ddUtilitiesSysAdmin.Visible)
+        Dim adminOperations As Integer
+        ConnectAsAdmin()
+        adminOperations = Rib.ddAnalysis.Items.Count
+        Assert.True(Rib.ddUtilitiesSysAdmin.Visible)
+        Assert.True(adminOperations > 1)
+    End Sub
+
+    <Fact>
+    Public Sub DisconnectRestoreAndAutoConnect()
+        ConnectAsAdmin()
+        Ui.Run(Sub() Rib.btnDisconnect.PerformClick())
+        Assert.False(Rib.ddOperations.Enabled)
+        Assert.Equal(0, Rib.ddOperations.Items.Count)
+
+        ' Restore puts the saved logon back in the boxes.
+        Ui.Run(Sub()
+                   Rib.ebServer.Text = ""
+                   Rib.ebDatabase.Text = ""
+                   Rib.ebUsername.Text = ""
+                   Rib.btnRestore.PerformClick()
+               End Sub)
+        Assert.Equal("LOCALHOST", Rib.ebServer.Text.ToUpper())
+        Assert.Equal("PEXDM", Rib.ebDatabase.Text.ToUpper())
+        Assert.Equal("SQSDBA", Rib.ebUsername.Text.ToUpper())
+
+        ' With Auto-connect ticked at the password prompt, the next start connects without asking.
+        Ui.Run(Sub() Rib.chkAutoConnect.PerformClick())
+        Ui.Expect("OK", Sub(f) Ui.AllControls(f).OfType(Of System.Windows.Forms.TextBox).First().Text = AdminPassword)
+        Ui.Run(Sub() Rib.btnConnect.PerformClick())
+        Ui.Run(Sub() Rib.btnDisconnect.PerformClick())
+        Ui.Restart()
+        Assert.True(Rib.ddOperations.Enabled)
+        Assert.Equal(0, Ui.Pending())
+        Ui.Run(Sub() Rib.chkAutoConnect.PerformClick())
+        Assert.False(Rib.chkAutoConnect.Checked)
+    End Sub
+
+End Class

@@ -1,0 +1,54 @@
+' Test support: the logon steps a person takes on the ribbon, and reads of the replacement database.
+Imports System.Windows.Forms
+Imports FenbeNix.DataMining
+Imports Npgsql
+
+Public Module Session
+
+    Public Const AdminUser As String = "sqsdba"
+    Public Const AdminPassword As String = "Admin-Local-2024"
+    Public Const ClerkUser As String = "clerk"
+    Public Const ClerkPassword As String = "Clerk-Local-2024"
+
+    Public ReadOnly Property Rib As ribMain
+        Get
+            Return Globals.Ribbons.ribMain
+        End Get
+    End Property
+
+    ''' <summary>Types the logon into the ribbon, clicks Connect and answers the password prompt.</summary>
+    Public Sub Connect(user As String, password As String, Optional database As String = "pexdm", Optional thenAnswer As String = Nothing)
+        Ui.Start()
+        Ui.Run(Sub()
+                   If Rib.chkAutoConnect.Checked Then Rib.chkAutoConnect.PerformClick()
+                   If Rib.chkIntegrated.Checked Then Rib.chkIntegrated.PerformClick()
+                   Rib.ebServer.Text = "localhost"
+                   Rib.ebDatabase.Text = database
+                   Rib.ebUsername.Text = user
+               End Sub)
+        Ui.Expect("OK", Sub(f) Ui.AllControls(f).OfType(Of TextBox).First().Text = password)
+        If thenAnswer IsNot Nothing Then Ui.Expect(thenAnswer)
+        Ui.Run(Sub() Rib.btnConnect.PerformClick())
+    End Sub
+
+    Public Sub ConnectAsAdmin()
+        Connect(AdminUser, AdminPassword)
+    End Sub
+
+    Public Function Scalar(sql As String, Optional database As String = "pexdm") As Object
+        Using cn As New NpgsqlConnection("Host=localhost;Database=" & database & ";Username=sa;Password=Sa-Local-2024")
+            cn.Open()
+            Using cmd As New NpgsqlCommand(sql, cn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Picks a drop-down item by its tag, as a person choosing it would.</summary>
+    Public Sub Choose(dd As Microsoft.Office.Tools.Ribbon.RibbonDropDown, tag As String)
+        Dim index = dd.Items.ToList().FindIndex(Function(i) CStr(i.Tag) = tag)
+        If index < 0 Then Throw New ArgumentException(tag & " is not in " & dd.Name)
+        Ui.Run(Sub() dd.PerformSelect(index))
+    End Sub
+
+End Module
