@@ -140,7 +140,7 @@ Namespace FenbeNix.DataMining
                 End Using
             End Using
 
-            Using frm As New frmDmLookup(field, rows)
+            Using frm As New frmDmLookup(field, "Using: " & usingValue & "  Module: " & moduleName, rows)
                 If frm.ShowDialog(TryCast(owner, IWin32Window)) <> DialogResult.OK Then Return ""
                 Return frm.SelectedCode
             End Using

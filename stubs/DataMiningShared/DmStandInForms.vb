@@ -1,6 +1,7 @@
 ' Stands in for the maker's shared DataMining criteria forms and lookup pick list: the two plain dialogs of the
 ' DataMining stand-in (see DmStandIn.vb). frmDmStandIn shows a code and what it was given, with OK and Cancel (or
-' two choices and Cancel); frmDmLookup is a pick list of code and description, with OK and Cancel.
+' two choices and Cancel); frmDmLookup is a pick list of code and description, with the Using and module it was
+' given, and OK and Cancel.
 Imports System.Drawing
 Imports System.Windows.Forms
 
@@ -56,7 +57,7 @@ Namespace FenbeNix.DataMining
         Private ReadOnly mCodes As New List(Of String)
         Private ReadOnly mList As ListBox
 
-        Friend Sub New(field As String, rows As IEnumerable(Of String()))
+        Friend Sub New(field As String, given As String, rows As IEnumerable(Of String()))
             Name = "frmDmLookup"
             Text = "Lookup: " & field
             StartPosition = FormStartPosition.CenterScreen
@@ -73,6 +74,7 @@ Namespace FenbeNix.DataMining
             Next
             AddHandler mList.DoubleClick, Sub() If mList.SelectedIndex >= 0 Then DialogResult = DialogResult.OK
             Controls.Add(mList)
+            Controls.Add(New Label With {.Name = "lblGiven", .Text = given, .Location = New Point(12, 268), .AutoSize = True})
 
             Dim ok As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(192, 264), .Size = New Size(75, 25),
                                        .DialogResult = DialogResult.OK}
