@@ -5,7 +5,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub EntryChecksRefuseBeforeConnecting()
-        Ui.Start()
+        Ui.Restart()
         Dim cases = {({"", "pexdm", "x", "False"}, "server name"),
                      ({"localhost", "", "x", "False"}, "database name"),
                      ({"localhost", "pexdm", "", "False"}, "must enter a user name"),
@@ -28,6 +28,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub WrongPasswordIsRefusedAndRightOneFillsTheMenus()
+        Ui.Restart()
         Ui.Seen.Clear()
         Connect(AdminUser, "wrong-password", thenAnswer:="OK")
         Assert.Contains("Can't connect", String.Join(" ", Ui.Seen))

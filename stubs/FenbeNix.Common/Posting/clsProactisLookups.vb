@@ -20,13 +20,15 @@ Namespace FenbeNix.Common
         End Function
 
         ''' <summary>
-        ''' The account's type number for the nominal: tens 10 x the account type when the account's type is
-        ''' the one the nominal takes (else 0); units 3 for the CRM, Bank and Prepayment Control ledgers,
-        ''' 2 for the Purchase and Nominal ledgers, 0 for any other. 0 when the nominal or account is unknown.
+        ''' The account's type number for the nominal, as the journal check reads it: tens 20 when the account is of
+        ''' the type the nominal takes and that type is 2 (posts without a flag), 10 when it is of the nominal's type 1
+        ''' (flagged orange), 0 when it is not of the nominal's type (flagged red); units 3 for the CRM, Bank and
+        ''' Prepayment Control ledgers (no flag), 2 for the Purchase and Nominal ledgers (orange), 0 for any other
+        ''' (red). So 23 is the one clean answer; 0 when the nominal or account is unknown.
         ''' </summary>
         Public Function CheckAccountForNominal(dl As clsDatabaseLogon, strNominal As String, strAccount As String) As Integer
             Const strSQL As String =
-                "SELECT CASE WHEN a.account_type = n.account_type THEN 10 * a.account_type ELSE 0 END" &
+                "SELECT CASE WHEN a.account_type <> n.account_type THEN 0 WHEN n.account_type = 2 THEN 20 ELSE 10 END" &
                 " + CASE WHEN a.ledger IN ('CRM', 'Bank', 'Prepayment Control') THEN 3" &
                 " WHEN a.ledger IN ('Purchase', 'Nominal') THEN 2 ELSE 0 END" &
                 " FROM nominal n, account a WHERE n.code = @nominal AND a.code = @account"
