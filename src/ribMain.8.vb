@@ -210,7 +210,8 @@ Partial Public Class ribMain
             'Force the focus onto Excel
             ssBringWindowToFront("EXCEL")
 
-            ' Focus has moved to the Excel window, so the stored tab is activated again.
+            ' Focus has moved to the Excel window, so the Data Mining tab (which holds the MAM group) is activated again.
+            mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
             mtabToActivate.RibbonUI.ActivateTab(mtabToActivate.ControlId.ToString)
 
         End If
