@@ -179,7 +179,7 @@ Partial Public Class ribMain
         ssShellOpen(strLogFile)
     End Sub
     Private Sub btnHelp_Click(sender As Object, e As RibbonControlEventArgs) Handles btnHelp.Click
-        System.Diagnostics.Process.Start("http://www2.helpdocs.example/Help/DataMining/Home.htm")
+        ssShellOpen("http://www2.helpdocs.example/Help/DataMining/Home.htm")
     End Sub
 
     Private Sub btnAbout_Click(sender As Object, e As RibbonControlEventArgs) Handles btnAbout.Click

@@ -45,20 +45,29 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub MenusFollowPermissionsAndLicence()
+        Dim tags = Function(dd As Microsoft.Office.Tools.Ribbon.RibbonDropDown) dd.Items.Select(Function(i) CStr(i.Tag)).Where(Function(t) t <> "XXX").OrderBy(Function(t) t).ToList()
+        Dim expected = Function(group As String, grantees As String()) CStr(Scalar(
+            "SELECT coalesce(string_agg(report_code, ',' ORDER BY report_code), '') FROM dm_reports WHERE report_group = @p0 AND NOT licence_reqd" &
+            " AND (EXISTS (SELECT 1 FROM dm_permissions p WHERE upper(p.grantee) = ANY(@p1) AND p.report_group = @p0)" &
+            "      OR report_code IN (SELECT report_code FROM dm_permissions p WHERE upper(p.grantee) = ANY(@p1)))", "quavivik", group, grantees))
         Connect(ClerkUser, ClerkPassword)
-        Dim tags = Function(dd As Microsoft.Office.Tools.Ribbon.RibbonDropDown) dd.Items.Select(Function(i) CStr(i.Tag)).ToList()
-        ' Reports that need the licence stay hidden: licences are refused here.
-        Dim licensed = CStr(Scalar("SELECT string_agg(report_code, ',') FROM dm_reports WHERE licence_reqd", "quavivik")).Split(","c)
-        For Each dd In {Rib.ddOperations, Rib.ddAnalysis, Rib.ddItems, Rib.ddStock, Rib.ddFinance, Rib.ddUtilitiesData}
-            Assert.Empty(tags(dd).Intersect(licensed))
-        Next
-        ' A plain user sees only the groups and reports granted to it.
+        ' Operations is granted to the clerk's group as a whole menu; Stock only report by report, one of
+        ' them to the clerk alone; reports that need the (refused) licence never show.
+        Assert.Equal(expected("Operations", {"STAFF", "CLERK"}), String.Join(",", tags(Rib.ddOperations)))
+        Assert.Equal(expected("Stock", {"STAFF", "CLERK"}), String.Join(",", tags(Rib.ddStock)))
+        Assert.Contains("STD_STK_TRF", tags(Rib.ddStock))
         Assert.False(Rib.ddUtilitiesSysAdmin.Visible)
-        Dim adminOperations As Integer
         ConnectAsAdmin()
-        adminOperations = Rib.ddAnalysis.Items.Count
+        Assert.Equal(expected("Analysis", {"SQSDBA"}), String.Join(",", tags(Rib.ddAnalysis)))
         Assert.True(Rib.ddUtilitiesSysAdmin.Visible)
-        Assert.True(adminOperations > 1)
+    End Sub
+
+    <Fact>
+    Public Sub LogonRecordIsRefusedByTheLicenceFromVersion2101()
+        Connect(AdminUser, AdminPassword, "pexdm2101", thenAnswer:="OK")
+        Assert.Contains("licenced concurrent user count", String.Join(" ", Ui.Seen))
+        Assert.Equal("System", Rib.tabFinance.Label)
+        Assert.Equal(0L, CLng(Scalar("SELECT count(*) FROM current_users", "pexdm2101")))
     End Sub
 
     <Fact>

@@ -71,11 +71,11 @@ Public Class JournalTests
         Dim docNo = Text(sheet, 2, 8)
         Assert.Matches("^[0-9]+$", docNo)
 
-        Dim stored = Scalar("SELECT string_agg(nominal || ' ' || account || ' ' || value || ' ' || user_value || ' ' || vat_code || ' ' || vat_value || ' ' || nom_cat, ', ' ORDER BY line_no) FROM journal_line WHERE document_no = " & docNo)
+        Dim stored = Scalar("SELECT string_agg(nominal || ' ' || account || ' ' || value || ' ' || user_value || ' ' || vat_code || ' ' || vat_value || ' ' || nom_cat, ', ' ORDER BY line_no) FROM journal_line WHERE document_no = @p0", "pexdm", CInt(docNo))
         ' Blank Value, User Value and VAT Value cells are stored as 0.
         Assert.Equal("1100 C001 -120.00 0.00  0.00 Control, 4000 C001 60.00 0.00 S 12.00 Normal, " &
                      "6000 C002 40.00 0.00 S 8.00 Normal, 2200 B001 20.00 100.00  0.00 VAT", stored)
-        Assert.Equal("JNL GBP false", Scalar("SELECT document_type || ' ' || currency || ' ' || reversed FROM journal_header WHERE document_no = " & docNo))
+        Assert.Equal("JNL GBP false", Scalar("SELECT document_type || ' ' || currency || ' ' || reversed FROM journal_header WHERE document_no = @p0", "pexdm", CInt(docNo)))
     End Sub
 
     <Fact>
@@ -122,7 +122,7 @@ Public Class JournalTests
         ' Posted reversed, as the Reverse option says.
         Assert.Equal("4.50 -0.75 -0.63 -3.13 | -0.12 -0.63 | true", Scalar("SELECT string_agg(value::text, ' ' ORDER BY line_no) || ' | ' || " &
                      "string_agg(vat_value::text, ' ' ORDER BY line_no) FILTER (WHERE line_no > 2) || ' | ' || bool_and(h.reversed) " &
-                     "FROM journal_line JOIN journal_header h USING (document_no) WHERE document_no = " & docNo))
+                     "FROM journal_line JOIN journal_header h USING (document_no) WHERE document_no = @p0", "pexdm", CInt(docNo)))
     End Sub
 
     <Fact>

@@ -35,10 +35,18 @@ Public Module Session
         Connect(AdminUser, AdminPassword)
     End Sub
 
+    ''' <summary>One value from the database; values are passed as @p0, @p1 ...</summary>
     Public Function Scalar(sql As String, Optional database As String = "pexdm") As Object
+        Return Scalar(sql, database, New Object() {})
+    End Function
+
+    Public Function Scalar(sql As String, database As String, ParamArray values As Object()) As Object
         Using cn As New NpgsqlConnection("Host=localhost;Database=" & database & ";Username=sa;Password=Sa-Local-2024")
             cn.Open()
             Using cmd As New NpgsqlCommand(sql, cn)
+                For i = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("p" & i, values(i))
+                Next
                 Return cmd.ExecuteScalar()
             End Using
         End Using

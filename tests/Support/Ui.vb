@@ -80,7 +80,7 @@ Public Module Ui
         Try
             mInvoker.BeginInvoke(New Action(
                 Sub()
-                    For Each f As Form In Application.OpenForms
+                    For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse()
                         If f Is mInvoker OrElse f Is Host OrElse Not f.Visible OrElse Not f.Modal Then Continue For
                         Dim a As Answer
                         SyncLock mAnswers

@@ -56,19 +56,8 @@ Namespace FenbeNix.DataMining
         Public Property FinanceNickname As String = ""
         Public Property ShowWeekendHumour As Boolean = False
 
-        Private mstrAutoConnect As String = "N"
-
-        ' "Y" or "N". The ribbon sets it from its Auto-connect box on every connect (Save runs only in the
-        ' maker's test modes), so it is stored as soon as it is set.
-        Public Property AutoConnect As String
-            Get
-                Return mstrAutoConnect
-            End Get
-            Set(ByVal value As String)
-                mstrAutoConnect = value
-                ssWriteKeyInHKCU(ConnectionKey(), "Auto Connect", value)
-            End Set
-        End Property
+        ' "Y" or "N"; stored by Save (the ribbon's Auto-connect box calls Save when ticked or cleared).
+        Public Property AutoConnect As String = "N"
 
         Public Sub RetrieveSettings()
             Dim strKey As String = ConnectionKey()
@@ -76,7 +65,7 @@ Namespace FenbeNix.DataMining
             DatabaseName = ssReadKeyInHKCU(strKey, "Database", "", False)
             UserName = ssReadKeyInHKCU(strKey, "User Name", "", False)
             IntegratedLogon = CBool(ssReadKeyInHKCU(strKey, "Integrated Logon", "False", False))
-            mstrAutoConnect = ssReadKeyInHKCU(strKey, "Auto Connect", "N", False)
+            AutoConnect = ssReadKeyInHKCU(strKey, "Auto Connect", "N", False)
             LogonCaption = ssReadKeyInHKCU(strKey, "Logon Caption", LogonCaption, False)
             strKey = SettingsKey()
             ProgramNickname = ssReadKeyInHKCU(strKey, "Program Nickname", "", False)
@@ -90,7 +79,7 @@ Namespace FenbeNix.DataMining
             ssWriteKeyInHKCU(strKey, "Database", DatabaseName)
             ssWriteKeyInHKCU(strKey, "User Name", UserName)
             ssWriteKeyInHKCU(strKey, "Integrated Logon", IntegratedLogon)
-            ssWriteKeyInHKCU(strKey, "Auto Connect", mstrAutoConnect)
+            ssWriteKeyInHKCU(strKey, "Auto Connect", AutoConnect)
             ssWriteKeyInHKCU(strKey, "Logon Caption", LogonCaption)
             strKey = SettingsKey()
             ssWriteKeyInHKCU(strKey, "Program Nickname", ProgramNickname)
