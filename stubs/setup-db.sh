@@ -18,7 +18,7 @@ setting() {  # setting KEY [DEFAULT]
     printf '%s' "${v:-${2:-}}"
 }
 
-MAIN_DBS="pexdm pexdm2101"
+MAIN_DBS="pexdm pexdm2101 pexmam"
 SECURITY_DB="$(setting SecurityDatabase quavivik)"
 JANICE_DB="$(setting JaniceDatabase janice)"
 SA_USER="$(setting SaUser sa)"

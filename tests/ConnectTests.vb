@@ -100,4 +100,53 @@ Public Class ConnectTests
         Assert.False(Rib.chkAutoConnect.Checked)
     End Sub
 
+    <Fact>
+    Public Sub ClearDefaultsShowsTheCompaniesListAndTakesTheChoice()
+        ConnectAsAdmin()
+        Assert.Equal("01", FenbeNix.DataMining.clsGlobals.gdl.CompanyCode)
+        Assert.True(Rib.chkClearDefs.Visible)
+        Dim listed As String() = Nothing
+        Ui.Run(Sub() Rib.chkClearDefs.Checked = True)
+        Ui.Expect("OK", Sub(f) Ui.AllControls(f).OfType(Of System.Windows.Forms.TextBox).First().Text = AdminPassword)
+        Ui.Expect("OK", Sub(f)
+                            Dim lst = Ui.AllControls(f).OfType(Of System.Windows.Forms.ListBox).First()
+                            listed = lst.Items.Cast(Of String).ToArray()
+                            lst.SelectedIndex = 1
+                        End Sub)
+        Ui.Run(Sub() Rib.btnConnect.PerformClick())
+        Assert.Equal({"01 - Contoso Engineering", "02 - Contoso Services"}, listed)
+        Assert.Equal("02", FenbeNix.DataMining.clsGlobals.gdl.CompanyCode)
+
+        Ui.Run(Sub() Rib.chkClearDefs.Checked = False)
+        Ui.Seen.Clear()
+        ConnectAsAdmin()
+        Assert.Equal(1, Ui.Seen.Count)
+        Assert.Equal("01", FenbeNix.DataMining.clsGlobals.gdl.CompanyCode)
+    End Sub
+
+    <Fact>
+    Public Sub MamDatabaseShowsTheMamMenuAndUtilities()
+        Connect(AdminUser, AdminPassword, "pexmam")
+        Assert.True(Rib.grpMAM.Visible)
+        Assert.Equal("MAM", Rib.ddBespoke.Label)
+        Assert.Equal("F1 Galtavan Reports", Rib.grpReportsBespoke.Label)
+        Assert.Equal({"XXX", "F1M_Report"}, Rib.ddBespoke.Items.Select(Function(i) CStr(i.Tag)).ToArray())
+
+        Ui.Expect("OK")
+        Ui.Run(Sub() Rib.btnMAMMaintain.PerformClick())
+        Dim book As String = Ui.Host.Application.ActiveWorkbook.Name
+        Assert.Contains("F1M_Indexes", book)
+        Ui.Seen.Clear()
+        Ui.Expect("OK")
+        Ui.Run(Sub() Rib.btnMAMUpdate.PerformClick())
+        Assert.Contains("Editing workbook: " & book, String.Join(" ", Ui.Seen))
+        Ui.Seen.Clear()
+        Ui.Expect("Cancel")
+        Ui.Run(Sub() Rib.btnMAMOptions.PerformClick())
+        Assert.Contains("F1M_Options", String.Join(" ", Ui.Seen))
+        Assert.Equal(0, Ui.Pending())
+        ' The MAM menus stay until Excel is started again.
+        Ui.Restart()
+    End Sub
+
 End Class

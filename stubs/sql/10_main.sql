@@ -1,7 +1,7 @@
--- database: pexdm pexdm2101
+-- database: pexdm pexdm2101 pexmam
 -- Stands in for the P-Ex (Proactis) main database tables that the FenbeNix.Common replacement reads and writes:
 -- versions, companies, licence details, users and their groups, system / Proactis Extra / workflow settings, network
--- locations, logged-on users, numbering sequences and the audit trail. The per-database values are in 11_ and 12_.
+-- locations, logged-on users, numbering sequences and the audit trail. The per-database values are in 11_ to 13_.
 -- Idempotent. psql variable os_users: the operating-system users (integrated logons), separated by spaces.
 
 CREATE TABLE IF NOT EXISTS system_versions (

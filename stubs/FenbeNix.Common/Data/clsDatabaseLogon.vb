@@ -205,9 +205,15 @@ Namespace FenbeNix.Common
                     End Select
                 Next
 
-                Dim dt As DataTable = QueryTable(ConnectString, "SELECT company_code FROM companies ORDER BY is_default DESC, company_code")
+                Dim dt As DataTable = QueryTable(ConnectString, "SELECT company_code, company_name FROM companies ORDER BY is_default DESC, company_code")
                 MultiCompany = dt.Rows.Count > 1
                 CompanyCode = If(dt.Rows.Count > 0, CStr(dt.Rows(0)("company_code")), "")
+                ' Clear defaults: the companies list instead of the default company, which Cancel keeps.
+                If ClearDefs AndAlso MultiCompany Then
+                    Dim strChoice As String = clsCommonForms.ShowSelectChoiceForm(Me, True, "Select Company", "Select the company to log on to...",
+                        dt.Rows.Cast(Of DataRow)().Select(Function(dr) CStr(dr("company_code")) & " - " & CStr(dr("company_name"))).ToArray())
+                    If strChoice <> "" Then CompanyCode = strChoice.Substring(0, strChoice.IndexOf(" - "))
+                End If
 
                 dt = QueryTable(ConnectString, "SELECT u.user_group, g.group_is_read_only FROM users u JOIN user_groups g ON g.group_code = u.user_group WHERE lower(u.user_name) = @login",
                                 "@login", LoginName)
