@@ -90,7 +90,7 @@ Public Class ConnectTests
 
         ' With Auto-connect ticked at the password prompt, the next start connects without asking.
         Ui.Run(Sub() Rib.chkAutoConnect.PerformClick())
-        Ui.Expect("OK", Sub(f) Ui.AllControls(f).OfType(Of System.Windows.Forms.TextBox).First().Text = AdminPassword)
+        ExpectPassword(AdminPassword)
         Ui.Run(Sub() Rib.btnConnect.PerformClick())
         Ui.Run(Sub() Rib.btnDisconnect.PerformClick())
         Ui.Restart()
@@ -107,7 +107,7 @@ Public Class ConnectTests
         Assert.True(Rib.chkClearDefs.Visible)
         Dim listed As String() = Nothing
         Ui.Run(Sub() Rib.chkClearDefs.Checked = True)
-        Ui.Expect("OK", Sub(f) Ui.AllControls(f).OfType(Of System.Windows.Forms.TextBox).First().Text = AdminPassword)
+        ExpectPassword(AdminPassword)
         Ui.Expect("OK", Sub(f)
                             Dim lst = Ui.AllControls(f).OfType(Of System.Windows.Forms.ListBox).First()
                             listed = lst.Items.Cast(Of String).ToArray()

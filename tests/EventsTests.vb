@@ -35,7 +35,7 @@ Public Class EventsTests
                    Rib.ebDatabase.Text = "pexdm"
                    Rib.ebUsername.Text = AdminUser
                End Sub)
-        Ui.Expect("OK", Sub(f) Ui.AllControls(f).OfType(Of System.Windows.Forms.TextBox).First().Text = AdminPassword)
+        ExpectPassword(AdminPassword)
         Ui.Run(Sub() Rib.btnConnect.PerformClick())
         Assert.True(Rib.ddOperations.Enabled)
 

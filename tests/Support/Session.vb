@@ -26,9 +26,14 @@ Public Module Session
                    Rib.ebDatabase.Text = database
                    Rib.ebUsername.Text = user
                End Sub)
-        Ui.Expect("OK", Sub(f) Ui.AllControls(f).OfType(Of TextBox).First().Text = password)
+        ExpectPassword(password)
         If thenAnswer IsNot Nothing Then Ui.Expect(thenAnswer)
         Ui.Run(Sub() Rib.btnConnect.PerformClick())
+    End Sub
+
+    ''' <summary>Queues the answer to the password prompt: the password typed, then OK.</summary>
+    Public Sub ExpectPassword(password As String)
+        Ui.Expect("OK", Sub(f) Ui.AllControls(f).OfType(Of TextBox).First().Text = password)
     End Sub
 
     Public Sub ConnectAsAdmin()
