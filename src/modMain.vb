@@ -521,8 +521,8 @@ Module modMain
             Exit Sub
         End If
 
-        ' These exits match those in SetUpCurrentUser, so gcCU is deleted only where a record
-        ' could have been added.
+        ' These exits match those in SetUpCurrentUser; gcCU is Nothing where no record was added
+        ' (test databases, a refused or failed logon), so nothing is deleted then.
         If gdl.DreamVersion = 0 Then
             Try
                 If gdl.FenbeNixUserGroup.GroupIsReadOnly = "Y" Then
@@ -537,6 +537,7 @@ Module modMain
             Exit Sub
         End If
 
+        If gcCU Is Nothing Then Exit Sub
         gcCU.Delete()
         gcCU = Nothing
     End Sub

@@ -28,6 +28,7 @@ Module modShowForms
             .StartPosition = FormStartPosition.CenterParent
             .ShowDialog()
         End With
+        frmX.Dispose()
     End Sub
 
     Public Sub ShowAboutForm(ByVal blnConnected As Boolean)
@@ -57,6 +58,7 @@ Module modShowForms
             .ExtraInfo = strExtra
             .ShowDialog()
         End With
+        frmX.Dispose()
     End Sub
     Public Function ShowPasswordForm(ByVal strCaption As String) As String
         '===================================================================
@@ -83,6 +85,7 @@ Module modShowForms
                 strPassword = .Password
             End With
         End With
+        frmX.Dispose()
         Return strPassword
     End Function
     Public Sub ShowWarningForm(ByVal strWarningText As String, ByVal strRegApplication As String, ByVal strRegSection As String, ByVal strRegKey As String)
@@ -113,5 +116,6 @@ Module modShowForms
             .TopMost = (Not gblnTesting)
             .ShowDialog()
         End With
+        frmX.Dispose()
     End Sub
 End Module

@@ -73,8 +73,8 @@ Partial Public Class ribMain
         Dim strSelectReport As String = "<Select Report>"
         Dim strSelectWhatever As String = ""
 
-        ' An exception stops filling the remaining groups, but the enabled state below still
-        ' reflects whatever items were added.
+        ' An exception stops filling the remaining groups and is shown, but the enabled state
+        ' below still reflects whatever items were added.
         Try
             For intGroupIndex = 1 To mintFinanceSecurityGroupCount
                 Select Case intGroupIndex
@@ -159,6 +159,7 @@ Partial Public Class ribMain
                 End If
             Next
         Catch ex As Exception
+            MessageBox.Show("An error occurred building the finance menus:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         End Try
 

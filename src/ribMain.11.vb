@@ -96,7 +96,7 @@ Partial Public Class ribMain
             End If
         End If
 
-        If gcDMIO.DatabaseName = "Janice2" Then
+        If gcDMIO.DatabaseName = "JANICE2" Then
             MessageBox.Show("Sorry, but you can't log on to Janice directly. Log on to Proactis, please!", "Logon Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return blnSuccess
         End If
@@ -292,7 +292,7 @@ Partial Public Class ribMain
                     gcPXNL.DatabaseLogon = gdl
 
                     If Not gcPXNL.Retrieve() Then
-                        MessageBox.Show("An Error ocurred retrieving the Proactis Extra network locations data!" & vbCrLf & gcPXSS.ErrorMessage, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show("An Error ocurred retrieving the Proactis Extra network locations data!" & vbCrLf & gcPXNL.ErrorMessage, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
 
                     gcPXWF = New clsPXWorkflowSettings()

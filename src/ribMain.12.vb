@@ -24,6 +24,7 @@ Partial Public Class ribMain
         Dim strNominal As String
         Dim intAccountType As Integer
         Dim intLastDataRow As Integer
+        Dim intLastNormalRow As Integer
         Dim sngTotalValue As Double
         Dim strVATStatus As String
         Dim sngNominalTotal As Double
@@ -213,15 +214,16 @@ Partial Public Class ribMain
                         sngVATAmount = Math.Round(sngNominalTotal * sngVATRate / 100, 2)
                         xlSheet.cells(intX, 7) = sngVATAmount
                         sngTransAmount += sngVATAmount
+                        intLastNormalRow = intX
                     End If
                     intX += 1
                 Loop
 
-                'line up the vat on the last data row with the control
+                'line up the vat on the last Normal row with the control
                 If sngTransAmount <> sngControlValue Then
-                    sngVATAmount = xlSheet.cells(intLastDataRow, 7).value
+                    sngVATAmount = xlSheet.cells(intLastNormalRow, 7).value
                     sngVATAmount -= (sngTransAmount - sngControlValue)
-                    xlSheet.cells(intLastDataRow, 7) = sngVATAmount
+                    xlSheet.cells(intLastNormalRow, 7) = sngVATAmount
                 End If
             End If
 

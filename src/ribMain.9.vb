@@ -91,8 +91,7 @@ Partial Public Class ribMain
                 ' menus, and the two log lines still bracket the attempt.
                 Try
                     ' With this placeholder and "Run a Query", ddUtilitiesSysAdmin holds two
-                    ' items, so the end-of-method count check enables it whatever mblnAdminUser
-                    ' is.
+                    ' items; the end-of-method check still enables it only for admin users.
                     gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
                     gobjRibbonItem.Label = "<Select Admin Utility>"
                     gobjRibbonItem.ScreenTip = "Select Admin Utility to Run"
@@ -425,6 +424,7 @@ Partial Public Class ribMain
                     Next
 
                 Catch ex As Exception
+                    MessageBox.Show("An error occurred building the utility menus:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                 End Try
 
@@ -605,6 +605,7 @@ Partial Public Class ribMain
                     Next
 
                 Catch ex As Exception
+                    MessageBox.Show("An error occurred building the report menus:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                 End Try
 
@@ -801,6 +802,7 @@ Partial Public Class ribMain
                         End If
 
                     Catch ex As Exception
+                        MessageBox.Show("An error occurred building the Janice menu:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                     End Try
 
@@ -863,7 +865,7 @@ Partial Public Class ribMain
 
         'Ensure Enabled ddowns are enabled and disabled ones aren't
         ddUtilitiesSupport.Enabled = ddUtilitiesSupport.Items.Count > 1
-        ddUtilitiesSysAdmin.Enabled = ddUtilitiesSysAdmin.Items.Count > 1
+        ddUtilitiesSysAdmin.Enabled = mblnAdminUser And ddUtilitiesSysAdmin.Items.Count > 1
         ddUtilitiesData.Enabled = ddUtilitiesData.Items.Count > 1
         ddOperations.Enabled = ddOperations.Items.Count > 1
         ddAnalysis.Enabled = ddAnalysis.Items.Count > 1

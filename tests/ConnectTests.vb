@@ -23,7 +23,15 @@ Public Class ConnectTests
             Assert.Contains(c.Item2, String.Join(" ", Ui.Seen))
             Assert.False(Rib.ddOperations.Enabled)
         Next
-        Ui.Run(Sub() Rib.chkIntegrated.Checked = False)
+        Ui.Run(Sub()
+                   Rib.chkIntegrated.Checked = False
+                   Rib.ebDatabase.Text = "Janice2"
+               End Sub)
+        Ui.Seen.Clear()
+        ExpectPassword("x")
+        Ui.Expect("OK")
+        Ui.Run(Sub() Rib.btnConnect.PerformClick())
+        Assert.Contains("can't log on to Janice directly", String.Join(" ", Ui.Seen))
     End Sub
 
     <Fact>
@@ -68,6 +76,9 @@ Public Class ConnectTests
         Assert.Contains("licenced concurrent user count", String.Join(" ", Ui.Seen))
         Assert.Equal("System", Rib.tabFinance.Label)
         Assert.Equal(0L, CLng(Scalar("SELECT count(*) FROM current_users", "pexdm2101")))
+        ' With no logon record to delete, Disconnect still lets go of the database.
+        Ui.Run(Sub() Rib.btnDisconnect.PerformClick())
+        Assert.Null(FenbeNix.DataMining.clsGlobals.gdl)
     End Sub
 
     <Fact>
@@ -131,6 +142,7 @@ Public Class ConnectTests
         Assert.Equal("MAM", Rib.ddBespoke.Label)
         Assert.Equal("F1 Galtavan Reports", Rib.grpReportsBespoke.Label)
         Assert.Equal({"XXX", "F1M_Report"}, Rib.ddBespoke.Items.Select(Function(i) CStr(i.Tag)).ToArray())
+        Assert.True(Rib.ddUtilitiesSysAdmin.Enabled)
 
         Ui.Expect("OK")
         Ui.Run(Sub() Rib.btnMAMMaintain.PerformClick())
@@ -145,6 +157,14 @@ Public Class ConnectTests
         Ui.Run(Sub() Rib.btnMAMOptions.PerformClick())
         Assert.Contains("F1M_Options", String.Join(" ", Ui.Seen))
         Assert.Equal(0, Ui.Pending())
+
+        ' A member of the administrators' group who is not an administrator sees the Admin menu disabled.
+        Scalar("DO $$BEGIN IF NOT EXISTS (SELECT 1 FROM pg_roles WHERE rolname = 'deputy') THEN " &
+               "CREATE ROLE deputy LOGIN PASSWORD 'Deputy-Local-2024' IN ROLE pex_users; END IF; END$$", "pexmam")
+        Scalar("INSERT INTO users (user_name, full_name, user_group) VALUES (@p0, 'Deputy administrator', 'SQSDBA') ON CONFLICT DO NOTHING", "pexmam", "deputy")
+        Connect("deputy", "Deputy-Local-2024", "pexmam")
+        Assert.True(Rib.ddUtilitiesSysAdmin.Visible)
+        Assert.False(Rib.ddUtilitiesSysAdmin.Enabled)
         ' The MAM menus stay until Excel is started again.
         Ui.Restart()
     End Sub

@@ -62,6 +62,7 @@ Namespace FenbeNix.Common
         Private ReadOnly mdicLocations As New Dictionary(Of String, String)
         Public Property DatabaseLogon As clsDatabaseLogon
         Public Property DebugLog As String = ""
+        Public Property ErrorMessage As String = ""
 
         Public Function Retrieve() As Boolean
             Try
@@ -71,6 +72,7 @@ Namespace FenbeNix.Common
                 Next
                 Return True
             Catch ex As Exception
+                ErrorMessage = ex.Message
                 If DebugLog <> "" Then ssLogFiles.AddToFileWithTimestamp(DebugLog, "Network locations: " & ex.Message)
                 Return False
             End Try
