@@ -20,8 +20,8 @@ Namespace FenbeNix.DataMining
             "SYS_JAN_CAL", "SYS_JAN_XML", "SYS_QRY", "SYS_SEC", "PCG_DKU_BOM", "FIN_ALL", "F1M_Options",
             "SUD_AHJ", "SUD_SSU", "SUD_STI", "SUD_PRP", "CDG_MTR", "CDG_UDR", "CDG_MRS", "CDG_MRB", "CDG_MRA", "CDG_MRR", "HTM_HLO"}
 
-        ' The report workbooks the add-in's sheet menu works on (ribMain.4 DC, .5 Lookup, .6 Import, .7 Update,
-        ' .8 journal posting): code | heading row | Using | flags set to "Y" (the others "N") | other properties |
+        ' The report workbooks the add-in's sheet menu works on (double-click, Lookup, Import, Update
+        ' and journal posting): code | heading row | Using | flags set to "Y" (the others "N") | other properties |
         ' page title (cell A3 is "code:page") | column titles in the heading row, "*" = lookup column (light green).
         ' {today}/{year}/{period} are today's date, year and month.
         Private ReadOnly ReportSheets As String() = {
