@@ -89,20 +89,20 @@ Public Class frmOptions
         If strEMail = "" Then
             ' A blank address is saved only after the user confirms it. Answering No keeps the
             ' dialog open.
-            If MessageBox.Show("Are you sure you want to save a blank Email address?", clsGlobals.gdl.AppAndVersion(2), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+            If MessageBox.Show("Are you sure you want to save a blank Email address?", clsGlobals.gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                 Return False
             End If
         Else
             If Not Net.ssRegex.ssRegexTestEmailAddress(strEMail, 1, False) Then
-                MessageBox.Show("The email address entered is invalid!", clsGlobals.gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show("The email address entered is invalid!", clsGlobals.gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
             End If
 
         End If
         ' Both zoom boxes are checked before the first registry write, so a bad zoom leaves both
         ' the stored and the running settings unchanged.
-        If Not CheckValidNumberInTextBox(txtZoomPort, "Zoom (portrait)", clsGlobals.gdl.AppAndVersion(2), True, True, False) Then Return False
-        If Not CheckValidNumberInTextBox(txtZoomLand, "Zoom (landscape)", clsGlobals.gdl.AppAndVersion(2), True, True, False) Then Return False
+        If Not CheckValidNumberInTextBox(txtZoomPort, "Zoom (portrait)", clsGlobals.gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), True, True, False) Then Return False
+        If Not CheckValidNumberInTextBox(txtZoomLand, "Zoom (landscape)", clsGlobals.gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), True, True, False) Then Return False
 
 
         '...Save new values to registry...
@@ -130,8 +130,7 @@ Public Class frmOptions
         gcDMRO.OverwriteReports = chkOverwriteReports.Checked
         gcDMRO.SaveLocation = txtDefSaveLoc.Text
         gcDMRO.FontFace = cboFontFace.SelectedValue
-        ' The value goes through its string form to become a Double.
-        gcDMRO.FontSize = CDbl(nudFontSize.Value.ToString)
+        gcDMRO.FontSize = CDbl(nudFontSize.Value)
         If chkNewWB.Checked Then
             gcDMRO.NewWorkbook = "Y"
         Else

@@ -176,9 +176,7 @@ Module modMain
         '===================================================================
         ' Returns the Version of the deployed version in clickonce
         '===================================================================
-        Dim strDeployVersionToReturn As String
-        strDeployVersionToReturn = ""
-        Return strDeployVersionToReturn
+        Return ""
     End Function
     Public Function GetDeploymentPath() As String
         '
@@ -335,10 +333,10 @@ Module modMain
             Case 6, 7
                 blnOK = True
             Case 98, 99 'Invalid password, or attempts exceeded
-                MessageBox.Show("Can't connect. Error is:" & vbNewLine & gdl.MiscErrorMessage, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Can't connect. Error is:" & vbNewLine & gdl.MiscErrorMessage, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 AddToFileWithTimestamp(gdl.ErrorLogFile, "*** Error " & intReturn & ": " & gdl.MiscErrorMessage)
             Case Else
-                MessageBox.Show(dl.ConnectionErrorMessage(intReturn), dl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(dl.ConnectionErrorMessage(intReturn), dl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Select
         Return blnOK
     End Function
@@ -430,7 +428,7 @@ Module modMain
             ' below the licence. For example, with 5 licences, 4 current logons are allowed
             ' and 5 are refused. A stale record for this same user is counted too.
             If intUserCount >= gdl.ProactisLicence.NumberOfUsers Then
-                MessageBox.Show("You cannot log on at the moment, because you would exceed your licenced concurrent user count. Please ask your administrator to clear any 'stuck' logons, or buy more licences!", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("You cannot log on at the moment, because you would exceed your licenced concurrent user count. Please ask your administrator to clear any 'stuck' logons, or buy more licences!", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 gcCU = Nothing
                 Return False
             End If
@@ -449,7 +447,7 @@ Module modMain
                     gcCU.Userid = gdl.UserName
                     gcCU.LogonApplication = gstrAppTitle
                 Else
-                    If MessageBox.Show("User " & UCase(gdl.UserName) & " is already logged on to " & gstrAppTitle & " on this computer" & vbNewLine & "(logon time " & gcCU.LogonTime & ")." & vbNewLine & "Do you wish to terminate the other session?", gdl.AppAndVersion(2), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
+                    If MessageBox.Show("User " & UCase(gdl.UserName) & " is already logged on to " & gstrAppTitle & " on this computer" & vbNewLine & "(logon time " & gcCU.LogonTime & ")." & vbNewLine & "Do you wish to terminate the other session?", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
                         gcCU = Nothing
                         Return False
                     End If
@@ -476,7 +474,7 @@ Module modMain
                     gcCU.LogonApplication = gstrAppTitle
                 Else
                     If blnDebuggingGroup Then
-                        If MessageBox.Show("User " & UCase(gdl.UserName) & " is already logged on to " & gstrAppTitle & " on this computer" & vbNewLine & "(logon time " & gcCU.LogonTime & ")." & vbNewLine & "Do you wish to terminate the other session?", gdl.AppAndVersion(2), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
+                        If MessageBox.Show("User " & UCase(gdl.UserName) & " is already logged on to " & gstrAppTitle & " on this computer" & vbNewLine & "(logon time " & gcCU.LogonTime & ")." & vbNewLine & "Do you wish to terminate the other session?", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
                             gcCU = Nothing
                             Return False
                         End If
@@ -486,7 +484,7 @@ Module modMain
                         gcCU.Userid = gdl.UserName
                         gcCU.LogonApplication = gstrAppTitle
                     Else
-                        MessageBox.Show("User " & UCase(gdl.UserName) & " is already logged on to " & gstrAppTitle & " at computer '" & gcCU.OtherComputer & "'." & vbNewLine & "Please log on at that computer or ask your administrator to clear the logon.", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("User " & UCase(gdl.UserName) & " is already logged on to " & gstrAppTitle & " at computer '" & gcCU.OtherComputer & "'." & vbNewLine & "Please log on at that computer or ask your administrator to clear the logon.", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Error)
                         gcCU = Nothing
                         Return False
                     End If
@@ -505,7 +503,7 @@ Module modMain
             Call UpdateProactisSequence(gdl, "LOGON")
             blnOK = True
         Else
-            MessageBox.Show("Could not add your logon sequence details. Please contact support!", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("Could not add your logon sequence details. Please contact support!", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' When gcCU is left as Nothing, the caller must not treat the user as logged on.
             ' The function returns False here.
             gcCU = Nothing
@@ -546,10 +544,8 @@ Module modMain
         ' 
         ' Where all the project data will be held (audit details , settings etc...)
         '
-        Dim ret As String
         Dim strDataFolder As String
 
-        ret = ""
         ' The temp folder path must end with a separator, because "Melviza\" is appended
         ' directly. The returned path keeps its trailing backslash.
         strDataFolder = ssFolderUserTemp() & "Melviza\"
@@ -558,8 +554,7 @@ Module modMain
         Else
             ssAddFolder(strDataFolder)
         End If
-        ret = strDataFolder
-        Return ret
+        Return strDataFolder
     End Function
 
 End Module

@@ -15,7 +15,7 @@ Module modShowForms
             ' Reading gdl.AppAndVersion throws when not connected. The fallback only changes
             ' the caption to "Options".
             Try
-                .FormCaption = gdl.AppAndVersion(2)
+                .FormCaption = gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App)
                 .FormComment = "Set the options for " & gstrAppTitle & " which don't appear on the ribbon..."
                 .FenbeNixLogoVisible = True
             Catch ex As Exception

@@ -37,7 +37,7 @@ Partial Public Class ribMain
             lngHeading = wkb.CustomDocumentProperties("HeadingRow").value
             strUsing = wkb.CustomDocumentProperties("Using").value
         Catch ex As Exception
-            MessageBox.Show("Sorry, an error occurred getting the necessary settings to create this journal:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show("Sorry, an error occurred getting the necessary settings to create this journal:" & vbNewLine & ex.Message, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End Try
         wkb = Nothing
@@ -61,7 +61,7 @@ Partial Public Class ribMain
         ' This check runs after the cells are read, so a workbook from another report still
         ' reaches this line, then exits without posting.
         If Not strReportCode = "FIN_JNL_STD" Then
-            MessageBox.Show("Sorry, you can only post from a journal posting sheet created in this program.", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show("Sorry, you can only post from a journal posting sheet created in this program.", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
 
@@ -76,7 +76,7 @@ Partial Public Class ribMain
             strCurrency = wkb.CustomDocumentProperties("Currency").value
             blnReverse = wkb.CustomDocumentProperties("Reverse").value
         Catch ex As Exception
-            MessageBox.Show("Sorry, an error occurred getting the necessary journal options to create this journal:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show("Sorry, an error occurred getting the necessary journal options to create this journal:" & vbNewLine & ex.Message, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End Try
         wkb = Nothing
@@ -122,7 +122,7 @@ Partial Public Class ribMain
             objAutoPost = Nothing
             objPostOptions = Nothing
         Else
-            MessageBox.Show("This function has not been enabled for Dream yet.", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show("This function has not been enabled for Dream yet.", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
     End Sub
@@ -191,7 +191,7 @@ Partial Public Class ribMain
         Dim objControlParameters As clsFenbeNixDmControlParameters
         Dim objReport As clsFenbeNixDmReport
 
-        objControlParameters = New clsFenbeNixDmControlParameters(gdl, PXCommonGlobals.gcDMRO, PXCommonGlobals.gstrSystemKeys(4), PXCommonGlobals.gcDMRO.MyEmailAddress, False, Globals.ThisAddIn.Application)
+        objControlParameters = New clsFenbeNixDmControlParameters(gdl, PXCommonGlobals.gcDMRO, PXCommonGlobals.gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), PXCommonGlobals.gcDMRO.MyEmailAddress, False, Globals.ThisAddIn.Application)
         objReportStructure = ShowForm_F1M_Indexes(objControlParameters)
 
         ' Nothing means the indexes form returned no report structure, so no report is run.
@@ -211,7 +211,7 @@ Partial Public Class ribMain
             ssBringWindowToFront("EXCEL")
 
             ' Focus has moved to the Excel window, so the Data Mining tab (which holds the MAM group) is activated again.
-            mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+            mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
             mtabToActivate.RibbonUI.ActivateTab(mtabToActivate.ControlId.ToString)
 
         End If
@@ -228,7 +228,7 @@ Partial Public Class ribMain
 
     Private Sub btnMAMOptions_Click(sender As Object, e As RibbonControlEventArgs) Handles btnMAMOptions.Click
         Dim objControlParameters As clsFenbeNixDmControlParameters
-        objControlParameters = New clsFenbeNixDmControlParameters(gdl, PXCommonGlobals.gcDMRO, PXCommonGlobals.gstrSystemKeys(4), PXCommonGlobals.gcDMRO.MyEmailAddress, False, Globals.ThisAddIn.Application)
+        objControlParameters = New clsFenbeNixDmControlParameters(gdl, PXCommonGlobals.gcDMRO, PXCommonGlobals.gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), PXCommonGlobals.gcDMRO.MyEmailAddress, False, Globals.ThisAddIn.Application)
         ShowForm_F1M_Options(objControlParameters)
     End Sub
 

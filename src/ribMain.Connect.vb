@@ -142,12 +142,12 @@ Partial Public Class ribMain
                     ' The SEAFOOD database gets no warning when the security data is missing.
                     If mdtReports Is Nothing Then
                         If gdl.Database <> "SEAFOOD" Then
-                            MessageBox.Show("The system could not retrieve the reports security list.", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            MessageBox.Show("The system could not retrieve the reports security list.", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
                     End If
                 Else
                     If gdl.Database <> "SEAFOOD" Then
-                        MessageBox.Show("The system could not connect to the security database tables.", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show("The system could not connect to the security database tables.", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
                 End If
 
@@ -265,14 +265,14 @@ Partial Public Class ribMain
                 gcSS.Company = gdl.CompanyCode
 
                 If Not gcSS.Retrieve() Then
-                    MessageBox.Show("Could not retrieve main system settings!", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show("Could not retrieve main system settings!", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
 
                 If gcSS.DreamIsPSF Then mstrSystem = "PSF"
 
                 gcLicenceDetails = gdl.LicenceDetails
 
-                gcLicence = New clsProactisLicence("Proactis", gdl.AppAndVersion(2))
+                gcLicence = New clsProactisLicence("Proactis", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App))
                 ' Licences are only read when the check returns 1. Any other result leaves them
                 ' unread without a message.
                 Select Case gcLicence.CheckProactisLicence(gcLicenceDetails.CompanyName, gcLicenceDetails.LicenceNo, False, False)
@@ -285,21 +285,21 @@ Partial Public Class ribMain
                     gcPXSS.DatabaseLogon = gdl
 
                     If Not gcPXSS.Retrieve() Then
-                        MessageBox.Show("An Error ocurred retrieving the Proactis Extra system settings!" & vbCrLf & gcPXSS.ErrorMessage, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show("An Error ocurred retrieving the Proactis Extra system settings!" & vbCrLf & gcPXSS.ErrorMessage, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
 
                     gcPXNL = New clsPXNetworkLocations
                     gcPXNL.DatabaseLogon = gdl
 
                     If Not gcPXNL.Retrieve() Then
-                        MessageBox.Show("An Error ocurred retrieving the Proactis Extra network locations data!" & vbCrLf & gcPXNL.ErrorMessage, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show("An Error ocurred retrieving the Proactis Extra network locations data!" & vbCrLf & gcPXNL.ErrorMessage, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
 
                     gcPXWF = New clsPXWorkflowSettings()
                     gcPXWF.DatabaseLogon = gdl
 
                     If Not gcPXWF.Retrieve() Then
-                        MessageBox.Show("Could not retrieve workflow settings!", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show("Could not retrieve workflow settings!", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
 
                     'User options for P-Ex
@@ -359,13 +359,13 @@ Partial Public Class ribMain
                             gblnDreamPostingPossible = True
                         Else
                             If AllowTestMode() Then
-                                gblnDreamPostingPossible = CanUserPostToDream(gdl.DreamVersion, False, True, gstrAppTitle, gdl.AppAndVersion(2), gdl.TestMode)
+                                gblnDreamPostingPossible = CanUserPostToDream(gdl.DreamVersion, False, True, gstrAppTitle, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), gdl.TestMode)
                             Else
                                 ' The per-user suppression flag uses the same section and key name
                                 ' as the ShowWarningForm call below. The warning is only shown
                                 ' when posting is not possible and the flag is still False.
                                 Dim blnTrialDreamPosting As Boolean = Convert.ToBoolean(ssGetSetting(gstrAppTitle, "Warnings", mstrSystem & " Warnings (" & gdl.UserName & ")", "False"))
-                                gblnDreamPostingPossible = CanUserPostToDream(gdl.DreamVersion, True, True, gstrAppTitle, gdl.AppAndVersion(2), blnTrialDreamPosting)
+                                gblnDreamPostingPossible = CanUserPostToDream(gdl.DreamVersion, True, True, gstrAppTitle, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), blnTrialDreamPosting)
                                 If Not gblnDreamPostingPossible And Not blnTrialDreamPosting Then
                                     If Not blnTrialDreamPosting Then
                                         strError = mstrSystem & " compatibility issues have been encountered."

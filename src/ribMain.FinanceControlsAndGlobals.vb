@@ -159,7 +159,7 @@ Partial Public Class ribMain
                 End If
             Next
         Catch ex As Exception
-            MessageBox.Show("An error occurred building the finance menus:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show("An error occurred building the finance menus:" & vbNewLine & ex.Message, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         End Try
 

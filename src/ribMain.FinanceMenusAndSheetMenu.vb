@@ -17,13 +17,12 @@ Partial Public Class ribMain
             Exit Sub 'happens when the ribbon is refreshed and the default item is activated
         End If
 
-        ' Tabs is indexed from zero, so index 2 is the third ribbon tab.
-        mtabToActivate = Globals.Ribbons.ribMain.Tabs(2) '2025-01-06 the STD Tab.
+        mtabToActivate = Globals.Ribbons.ribMain.tabFinance '2025-01-06 the STD Tab.
 
         Dim blnNewFileActivated As Boolean
-        Dim objretReplyID As clsFenbeNixDmReportStructure = Nothing
+        Dim objReportStructure As clsFenbeNixDmReportStructure = Nothing
 
-        Dim objcontrolpars As New clsFenbeNixDmControlParameters(gdl, gcDMRO, gstrSystemKeys(4), gcDMRO.MyEmailAddress, gcSS.DreamIsPSF, Globals.ThisAddIn.Application)
+        Dim objcontrolpars As New clsFenbeNixDmControlParameters(gdl, gcDMRO, gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress, gcSS.DreamIsPSF, Globals.ThisAddIn.Application)
         Select Case ddFinListings.SelectedItem.Tag
             Case "STD_MFF_ADD"
                 blnNewFileActivated = clsFenbeNixDmMenus.Show_STD_MFF_ADD(objcontrolpars)
@@ -60,18 +59,18 @@ Partial Public Class ribMain
 
         Dim blnNoWindowsRequired As Boolean = False
         Dim blnNewFileActivated As Boolean
-        Dim objretReplyID As clsFenbeNixDmReportStructure = Nothing
+        Dim objReportStructure As clsFenbeNixDmReportStructure = Nothing
 
-        Dim objcontrolpars As New clsFenbeNixDmControlParameters(gdl, gcDMRO, gstrSystemKeys(4), gcDMRO.MyEmailAddress, gcSS.DreamIsPSF, Globals.ThisAddIn.Application)
+        Dim objcontrolpars As New clsFenbeNixDmControlParameters(gdl, gcDMRO, gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress, gcSS.DreamIsPSF, Globals.ThisAddIn.Application)
         Select Case ddFinUtils.SelectedItem.Tag
             Case "FIN_ALL"
                 blnNoWindowsRequired = True
                 blnNewFileActivated = clsFenbeNixDmMenus.Show_FIN_ALL(objcontrolpars)
-                mtabToActivate = Globals.Ribbons.ribMain.Tabs(2)
+                mtabToActivate = Globals.Ribbons.ribMain.tabFinance
 
             Case "FIN_JNL_STD"
                 blnNewFileActivated = clsFenbeNixDmMenus.Show_FIN_JNL_STD(objcontrolpars)
-                mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+                mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
                 ' The sheet menu is shown first. The checkbox is then set to match, with
                 ' mblnSkipProcedure raised only for that assignment.
                 If blnNewFileActivated Then
@@ -155,7 +154,7 @@ Partial Public Class ribMain
                 intHeadingRow = .CustomDocumentProperties.Item("HeadingRow").Value
                 strUsing = .CustomDocumentProperties.Item("Using").Value
             Catch ex As Exception
-                MessageBox.Show("Sorry, an error occurred getting the necessary settings to manage the update:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show("Sorry, an error occurred getting the necessary settings to manage the update:" & vbNewLine & ex.Message, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End Try
         End With
@@ -290,7 +289,7 @@ Partial Public Class ribMain
             ' An unknown ReportCode warns the user. A known code with an unlisted column title
             ' does nothing at all.
             Case Else
-                MessageBox.Show("Sorry, can't identify the kind of double-click substitute action to perform!", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show("Sorry, can't identify the kind of double-click substitute action to perform!", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
         End Select
 

@@ -9,51 +9,51 @@ Partial Public Class ribMain
 
     Private Function GetGridData(ByVal intCols As Integer, ByVal intHeadingRow As Integer) As DataTable
         Dim dtResults As DataTable = Nothing
-        Dim drNew As DataColumn
+        Dim dcNew As DataColumn
         ' Reused for every row; each pass overwrites all intCols elements.
         Dim astrData(0 To intCols - 1) As String
 
         dtResults = New DataTable
 
-        drNew = New DataColumn
-        drNew.ColumnName = "Nominal"
-        drNew.DataType = System.Type.GetType("System.String")
-        dtResults.Columns.Add(drNew)
+        dcNew = New DataColumn
+        dcNew.ColumnName = "Nominal"
+        dcNew.DataType = System.Type.GetType("System.String")
+        dtResults.Columns.Add(dcNew)
 
-        drNew = New DataColumn
-        drNew.ColumnName = "Account"
-        drNew.DataType = System.Type.GetType("System.String")
-        dtResults.Columns.Add(drNew)
+        dcNew = New DataColumn
+        dcNew.ColumnName = "Account"
+        dcNew.DataType = System.Type.GetType("System.String")
+        dtResults.Columns.Add(dcNew)
 
-        drNew = New DataColumn
-        drNew.ColumnName = "Description"
-        drNew.DataType = System.Type.GetType("System.String")
-        dtResults.Columns.Add(drNew)
+        dcNew = New DataColumn
+        dcNew.ColumnName = "Description"
+        dcNew.DataType = System.Type.GetType("System.String")
+        dtResults.Columns.Add(dcNew)
 
-        drNew = New DataColumn
-        drNew.ColumnName = "Value"
-        drNew.DataType = System.Type.GetType("System.Decimal")
-        dtResults.Columns.Add(drNew)
+        dcNew = New DataColumn
+        dcNew.ColumnName = "Value"
+        dcNew.DataType = System.Type.GetType("System.Decimal")
+        dtResults.Columns.Add(dcNew)
 
-        drNew = New DataColumn
-        drNew.ColumnName = "UserValue"
-        drNew.DataType = System.Type.GetType("System.Decimal")
-        dtResults.Columns.Add(drNew)
+        dcNew = New DataColumn
+        dcNew.ColumnName = "UserValue"
+        dcNew.DataType = System.Type.GetType("System.Decimal")
+        dtResults.Columns.Add(dcNew)
 
-        drNew = New DataColumn
-        drNew.ColumnName = "VATCode"
-        drNew.DataType = System.Type.GetType("System.String")
-        dtResults.Columns.Add(drNew)
+        dcNew = New DataColumn
+        dcNew.ColumnName = "VATCode"
+        dcNew.DataType = System.Type.GetType("System.String")
+        dtResults.Columns.Add(dcNew)
 
-        drNew = New DataColumn
-        drNew.ColumnName = "VATValue"
-        drNew.DataType = System.Type.GetType("System.Decimal")
-        dtResults.Columns.Add(drNew)
+        dcNew = New DataColumn
+        dcNew.ColumnName = "VATValue"
+        dcNew.DataType = System.Type.GetType("System.Decimal")
+        dtResults.Columns.Add(dcNew)
 
-        drNew = New DataColumn
-        drNew.ColumnName = "NomCat"
-        drNew.DataType = System.Type.GetType("System.String")
-        dtResults.Columns.Add(drNew)
+        dcNew = New DataColumn
+        dcNew.ColumnName = "NomCat"
+        dcNew.DataType = System.Type.GetType("System.String")
+        dtResults.Columns.Add(dcNew)
 
         With Globals.ThisAddIn.Application.ActiveWorkbook.ActiveSheet
             ' Data starts below the heading; heading row 3 means reading begins at row 4.

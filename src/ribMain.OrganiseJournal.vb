@@ -25,14 +25,14 @@ Partial Public Class ribMain
         Dim intAccountType As Integer
         Dim intLastDataRow As Integer
         Dim intLastNormalRow As Integer
-        Dim sngTotalValue As Double
+        Dim dblTotalValue As Double
         Dim strVATStatus As String
-        Dim sngNominalTotal As Double
-        Dim sngTransAmount As Double
-        Dim sngVATRate As Double
-        Dim sngVATAmount As Double
-        Dim sngControlValue As Double
-        Dim sngRowValue As Double
+        Dim dblNominalTotal As Double
+        Dim dblTransAmount As Double
+        Dim dblVATRate As Double
+        Dim dblVATAmount As Double
+        Dim dblControlValue As Double
+        Dim dblRowValue As Double
         Dim intVATRow As Integer
         Dim intRowCount As Integer
         Dim intVATCount(1) As Integer
@@ -142,7 +142,7 @@ Partial Public Class ribMain
                     If strReportType = "VAT" Then
                         'need to store vat row number for later (summing the values now would mean that the order would get fouled)
                         intVATRow = intX
-                        sngControlValue = xlSheet.cells(intX, 4).value
+                        dblControlValue = xlSheet.cells(intX, 4).value
                     End If
                     intX += 1
                 Loop
@@ -152,13 +152,13 @@ Partial Public Class ribMain
 
             'calc sum of value column values (the total that is missing from the bottom of each row type)
             'Also need to check vat treatment
-            sngTotalValue = 0
+            dblTotalValue = 0
             Do Until xlSheet.cells(intX, 1).text = ""
 
                 strReportType = xlSheet.cells(intX, 8).text
                 strVATStatus = xlSheet.cells(intX, 6).text
 
-                If strReportType = "Normal" Then sngTotalValue += xlSheet.cells(intX, 4).value
+                If strReportType = "Normal" Then dblTotalValue += xlSheet.cells(intX, 4).value
                 If intVATCount(1) = 1 Then
                     If strReportType = "Normal" Then
                         If strVATStatus = "" Then
@@ -171,24 +171,24 @@ Partial Public Class ribMain
 
             Loop
 
-            If intVATCount(1) = 1 Then xlSheet.cells(intVATRow, 5) = sngTotalValue
+            If intVATCount(1) = 1 Then xlSheet.cells(intVATRow, 5) = dblTotalValue
 
             intX = intHeadingRow + 1
-            sngTransAmount = 0
+            dblTransAmount = 0
 
             'make sure that the value row is within 1/10 penny of vat plus normal (plus control)
             If intVATCount(1) = 1 Then
                 ' Uses the first data row's column 4, not the VAT row's. For example, -120 + 100
                 ' Normal + 20 control gives 0 and passes.
-                sngRowValue = xlSheet.cells(intX, 4).Value
-                sngTransAmount = Math.Round(sngRowValue + sngTotalValue + sngControlValue, 2)
+                dblRowValue = xlSheet.cells(intX, 4).Value
+                dblTransAmount = Math.Round(dblRowValue + dblTotalValue + dblControlValue, 2)
             Else
-                sngTransAmount = Math.Round(sngTotalValue, 2)
+                dblTransAmount = Math.Round(dblTotalValue, 2)
             End If
 
             ' After rounding to 2 places, only 0.00 passes. A result of 0.004 rounds to 0.00, but
             ' anything that rounds to 0.01 or more gets flagged.
-            If sngTransAmount > 0.005 Or sngTransAmount < -0.005 Then
+            If dblTransAmount > 0.005 Or dblTransAmount < -0.005 Then
                 xlSheet.cells(intX, 4).interior.color = Drawing.Color.Tomato
                 blnOnTrack = False
             Else
@@ -198,7 +198,7 @@ Partial Public Class ribMain
 
             If intVATCount(1) = 1 Then
                 intX = intHeadingRow + 1
-                sngTransAmount = 0
+                dblTransAmount = 0
 
                 Do Until xlSheet.cells(intX, 1).text = ""
 
@@ -207,23 +207,23 @@ Partial Public Class ribMain
                     If strReportType = "Normal" Then
                         'set vat amount in excel
                         strVATStatus = xlSheet.cells(intX, 6).text
-                        sngNominalTotal = xlSheet.cells(intX, 4).value
-                        sngVATRate = GetVATRateForDate(gdl, strVATStatus, DateTime.MinValue)
+                        dblNominalTotal = xlSheet.cells(intX, 4).value
+                        dblVATRate = GetVATRateForDate(gdl, strVATStatus, DateTime.MinValue)
                         ' Math.Round defaults to half-to-even, so 0.625 at rate 20 gives 0.125,
                         ' which rounds to 0.12, not 0.13.
-                        sngVATAmount = Math.Round(sngNominalTotal * sngVATRate / 100, 2)
-                        xlSheet.cells(intX, 7) = sngVATAmount
-                        sngTransAmount += sngVATAmount
+                        dblVATAmount = Math.Round(dblNominalTotal * dblVATRate / 100, 2)
+                        xlSheet.cells(intX, 7) = dblVATAmount
+                        dblTransAmount += dblVATAmount
                         intLastNormalRow = intX
                     End If
                     intX += 1
                 Loop
 
                 'line up the vat on the last Normal row with the control
-                If sngTransAmount <> sngControlValue Then
-                    sngVATAmount = xlSheet.cells(intLastNormalRow, 7).value
-                    sngVATAmount -= (sngTransAmount - sngControlValue)
-                    xlSheet.cells(intLastNormalRow, 7) = sngVATAmount
+                If dblTransAmount <> dblControlValue Then
+                    dblVATAmount = xlSheet.cells(intLastNormalRow, 7).value
+                    dblVATAmount -= (dblTransAmount - dblControlValue)
+                    xlSheet.cells(intLastNormalRow, 7) = dblVATAmount
                 End If
             End If
 
@@ -236,7 +236,7 @@ Partial Public Class ribMain
             Return blnOnTrack
 
         Catch oErr As Exception
-            MessageBox.Show("Error preparing journal:" & vbNewLine & oErr.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show("Error preparing journal:" & vbNewLine & oErr.Message, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return False
         End Try
 

@@ -12,14 +12,14 @@ Partial Public Class ribMain
         If ddReplenishment.SelectedItemIndex = 0 Then Exit Sub
 
         ' This is set before the run so a successful pick returns the user to this tab. Finance
-        ' uses Tabs(2) instead.
-        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.Tabs(1)
+        ' uses tabFinance instead.
+        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.tabDataMining
 
         Dim blnSuccessful As Boolean
         Dim objReportStructure As clsFenbeNixDmReportStructure = Nothing
         Dim expParam As clsFenbeNixDmControlParameters
 
-        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(4), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF, FenbeNix.DataMining.Globals.ThisAddIn.Application)
+        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF, FenbeNix.DataMining.Globals.ThisAddIn.Application)
 
         ' Replenishment entries are audited as "U" by default, and only STD_SRU_RPT switches to
         ' "R". The other menus pass a fixed action to the audit call.
@@ -63,13 +63,13 @@ Partial Public Class ribMain
     Private Sub ddListings_SelectionChanged(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ddListings.SelectionChanged
         If ddListings.SelectedItemIndex = 0 Then Exit Sub
 
-        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.Tabs(1)
+        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.tabDataMining
 
         Dim blnSuccessful As Boolean
         Dim objReportStructure As clsFenbeNixDmReportStructure = Nothing
         Dim expParam As clsFenbeNixDmControlParameters
 
-        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(4), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF, FenbeNix.DataMining.Globals.ThisAddIn.Application)
+        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF, FenbeNix.DataMining.Globals.ThisAddIn.Application)
 
         Select Case ddListings.SelectedItem.Tag
             Case "STD_MFT_AIL" : blnSuccessful = FenbeNix.DataMining.clsFenbeNixDmMenus.Show_STD_MFT_AIL(expParam)
@@ -92,7 +92,7 @@ Partial Public Class ribMain
     Private Sub ddBespoke_SelectionChanged(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ddBespoke.SelectionChanged
         If ddBespoke.SelectedItemIndex = 0 Then Exit Sub
 
-        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.Tabs(1)
+        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.tabDataMining
 
         Dim blnSuccessful As Boolean
         Dim objReportStructure As clsFenbeNixDmReportStructure = Nothing
@@ -100,7 +100,7 @@ Partial Public Class ribMain
 
         ' When mblnMAM is True, the PSF flag is forced to False for bespoke reports; otherwise the
         ' global setting applies. The utilities handler does the same.
-        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(4), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, If(mblnMAM = True, False, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF), FenbeNix.DataMining.Globals.ThisAddIn.Application)
+        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, If(mblnMAM = True, False, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF), FenbeNix.DataMining.Globals.ThisAddIn.Application)
 
         Select Case ddBespoke.SelectedItem.Tag
             Case "PCG_RPT_DPL" : blnSuccessful = FenbeNix.DataMining.clsFenbeNixDmMenus.Show_PCG_DPL(expParam)
@@ -179,14 +179,14 @@ Partial Public Class ribMain
     Private Sub ddDKUtilities_SelectionChanged(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ddDKUtilities.SelectionChanged
         If ddDKUtilities.SelectedItemIndex = 0 Then Exit Sub
 
-        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.Tabs(1)
+        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.tabDataMining
 
         Dim blnSuccessful As Boolean
         Dim objReportStructure As clsFenbeNixDmReportStructure = Nothing
         Dim expParam As clsFenbeNixDmControlParameters
         Dim objAC As clsFenbeNixDmActionCriteria = Nothing
 
-        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(4), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, If(mblnMAM = True, False, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF), FenbeNix.DataMining.Globals.ThisAddIn.Application)
+        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, If(mblnMAM = True, False, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF), FenbeNix.DataMining.Globals.ThisAddIn.Application)
 
         Select Case CStr(ddDKUtilities.SelectedItem.Tag)
             Case "PCG_DKU_BOM" : blnSuccessful = FenbeNix.DataMining.clsFenbeNixDmMenus.Show_PCG_DKU_BOM(expParam)
@@ -226,7 +226,7 @@ Partial Public Class ribMain
     Private Sub ddJanice_SelectionChanged(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ddJanice.SelectionChanged
         If ddJanice.SelectedItemIndex = 0 Then Exit Sub
 
-        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.Tabs(1)
+        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.tabDataMining
 
         Dim blnNoSetupStage As Boolean = True
         Dim blnSuccessful As Boolean
@@ -239,7 +239,7 @@ Partial Public Class ribMain
 
         ' Janice tools get jdl and always get False for the PSF flag. The audit entry below is
         ' still written through gdl.
-        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.jdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(4), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, False, FenbeNix.DataMining.Globals.ThisAddIn.Application)
+        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.jdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, False, FenbeNix.DataMining.Globals.ThisAddIn.Application)
 
         Select Case ddJanice.SelectedItem.Tag
             Case "JAN_B2J" : blnSuccessful = FenbeNix.DataMining.clsFenbeNixDmMenus.Show_JAN_B2J(expParam)
@@ -279,14 +279,14 @@ Partial Public Class ribMain
     Private Sub ddFinance_SelectionChanged(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ddFinance.SelectionChanged
         If ddFinance.SelectedItemIndex = 0 Then Exit Sub
 
-        ' Finance lands on Tabs(2), while every other menu activates Tabs(1).
-        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.Tabs(2)
+        ' Finance lands on tabFinance, while every other menu activates tabDataMining.
+        Me.mtabToActivate = FenbeNix.DataMining.Globals.Ribbons.ribMain.tabFinance
 
         Dim blnSuccessful As Boolean
         Dim objReportStructure As clsFenbeNixDmReportStructure = Nothing
         Dim expParam As clsFenbeNixDmControlParameters
 
-        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(4), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF, FenbeNix.DataMining.Globals.ThisAddIn.Application)
+        expParam = New clsFenbeNixDmControlParameters(FenbeNix.DataMining.clsGlobals.gdl, clsFenbeNixCommonGlobals.gcDMRO, clsFenbeNixCommonGlobals.gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress, clsFenbeNixCommonGlobals.gcSS.DreamIsPSF, FenbeNix.DataMining.Globals.ThisAddIn.Application)
 
         Select Case ddFinance.SelectedItem.Tag
             Case "FIN_AST" : blnSuccessful = FenbeNix.DataMining.clsFenbeNixDmMenus.Show_FIN_AST(expParam)

@@ -15,20 +15,20 @@ Partial Public Class ribMain
     ''' </summary>
     Private Sub SetupRibbonControls(ByVal blnEnable As Boolean, ByVal blnMultiCompany As Boolean)
 
-        Dim gobjRibbonItem As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem
+        Dim objRibbonItem As Microsoft.Office.Tools.Ribbon.RibbonDropDownItem
 
-        Dim gstrUser As String = ssOpSysServices.GetDomainUserName
+        Dim strUser As String = ssOpSysServices.GetDomainUserName
 
-        Dim gblnJaniceRelatedUser As Boolean = False
-        Dim gblnJaniceReportsUser As Boolean = False
+        Dim blnJaniceRelatedUser As Boolean = False
+        Dim blnJaniceReportsUser As Boolean = False
 
-        Dim gdvReports As DataView
-        Dim gstrMenu As String = ""
-        Dim gstrFirstItemTitle As String = "<Select Report>"
-        Dim gstrMenuTitle As String = ""
-        Dim gstrMenuSubTitle As String = ""
-        Dim gobjRibbonMenu As Microsoft.Office.Tools.Ribbon.RibbonDropDown = Nothing
-        Dim gintGroup As Short
+        Dim dvReports As DataView
+        Dim strMenu As String = ""
+        Dim strFirstItemTitle As String = "<Select Report>"
+        Dim strMenuTitle As String = ""
+        Dim strMenuSubTitle As String = ""
+        Dim objRibbonMenu As Microsoft.Office.Tools.Ribbon.RibbonDropDown = Nothing
+        Dim intGroup As Short
 
         'Initially disable and hide all
         ddUtilitiesSupport.Enabled = mblnSupportUser
@@ -92,35 +92,35 @@ Partial Public Class ribMain
                 Try
                     ' With this placeholder and "Run a Query", ddUtilitiesSysAdmin holds two
                     ' items; the end-of-method check still enables it only for admin users.
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "<Select Admin Utility>"
-                    gobjRibbonItem.ScreenTip = "Select Admin Utility to Run"
-                    gobjRibbonItem.SuperTip = "Select Admin Utility to Run"
-                    gobjRibbonItem.Tag = "XXX"
-                    ddUtilitiesSysAdmin.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "<Select Admin Utility>"
+                    objRibbonItem.ScreenTip = "Select Admin Utility to Run"
+                    objRibbonItem.SuperTip = "Select Admin Utility to Run"
+                    objRibbonItem.Tag = "XXX"
+                    ddUtilitiesSysAdmin.Items.Add(objRibbonItem)
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "Run a Query"
-                    gobjRibbonItem.Image = My.Resources.box_white_surprise32
-                    gobjRibbonItem.ScreenTip = "Run a Query"
-                    gobjRibbonItem.SuperTip = "Run a Query"
-                    gobjRibbonItem.Tag = "SYS_QRY"
-                    ddUtilitiesSysAdmin.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "Run a Query"
+                    objRibbonItem.Image = My.Resources.box_white_surprise32
+                    objRibbonItem.ScreenTip = "Run a Query"
+                    objRibbonItem.SuperTip = "Run a Query"
+                    objRibbonItem.Tag = "SYS_QRY"
+                    ddUtilitiesSysAdmin.Items.Add(objRibbonItem)
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "<Select Report>"
-                    gobjRibbonItem.ScreenTip = "Select MAM Report"
-                    gobjRibbonItem.SuperTip = "Select MAM Report"
-                    gobjRibbonItem.Tag = "XXX"
-                    ddBespoke.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "<Select Report>"
+                    objRibbonItem.ScreenTip = "Select MAM Report"
+                    objRibbonItem.SuperTip = "Select MAM Report"
+                    objRibbonItem.Tag = "XXX"
+                    ddBespoke.Items.Add(objRibbonItem)
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "Management Reporting"
-                    gobjRibbonItem.Image = My.Resources.sports_car32
-                    gobjRibbonItem.ScreenTip = "Management Reporting"
-                    gobjRibbonItem.SuperTip = "Management Reporting"
-                    gobjRibbonItem.Tag = "F1M_Report"
-                    ddBespoke.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "Management Reporting"
+                    objRibbonItem.Image = My.Resources.sports_car32
+                    objRibbonItem.ScreenTip = "Management Reporting"
+                    objRibbonItem.SuperTip = "Management Reporting"
+                    objRibbonItem.Tag = "F1M_Report"
+                    ddBespoke.Items.Add(objRibbonItem)
 
                     ' grpUtilities is made visible here only for support users.
                     If mblnSupportUser Then
@@ -156,111 +156,111 @@ Partial Public Class ribMain
                 'Commented to prevent data manipulations and most support users having access to Support Utilities FIRE-647
                 If mblnSupportUser Then
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "<Select Option>"
-                    gobjRibbonItem.ScreenTip = "Select Support Utility to Run"
-                    gobjRibbonItem.SuperTip = "Select Support Utility to Run"
-                    gobjRibbonItem.Tag = "XXX"
-                    ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "<Select Option>"
+                    objRibbonItem.ScreenTip = "Select Support Utility to Run"
+                    objRibbonItem.SuperTip = "Select Support Utility to Run"
+                    objRibbonItem.Tag = "XXX"
+                    ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "Ad-hoc Job"
-                    gobjRibbonItem.Image = My.Resources.magic_wand32
-                    gobjRibbonItem.ScreenTip = "Melviza Utilities"
-                    gobjRibbonItem.SuperTip = "Run Ad-hoc Job as in sub 'AdhocJob()'."
-                    gobjRibbonItem.Tag = "SUD_AHJ"
-                    ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "Ad-hoc Job"
+                    objRibbonItem.Image = My.Resources.magic_wand32
+                    objRibbonItem.ScreenTip = "Melviza Utilities"
+                    objRibbonItem.SuperTip = "Run Ad-hoc Job as in sub 'AdhocJob()'."
+                    objRibbonItem.Tag = "SUD_AHJ"
+                    ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "Melviza Utilities"
-                    gobjRibbonItem.Image = My.Resources.spy32
-                    gobjRibbonItem.ScreenTip = "Melviza Utilities"
-                    gobjRibbonItem.SuperTip = "Tools and utilities for use by the system authors."
-                    gobjRibbonItem.Tag = "SUD_SSU"
-                    ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "Melviza Utilities"
+                    objRibbonItem.Image = My.Resources.spy32
+                    objRibbonItem.ScreenTip = "Melviza Utilities"
+                    objRibbonItem.SuperTip = "Tools and utilities for use by the system authors."
+                    objRibbonItem.Tag = "SUD_SSU"
+                    ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "STITCH Import"
-                    gobjRibbonItem.Image = My.Resources.import32
-                    gobjRibbonItem.ScreenTip = "Melviza Utilities"
-                    gobjRibbonItem.SuperTip = "Import Client Data for a STITCH database."
-                    gobjRibbonItem.Tag = "SUD_STI"
-                    ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "STITCH Import"
+                    objRibbonItem.Image = My.Resources.import32
+                    objRibbonItem.ScreenTip = "Melviza Utilities"
+                    objRibbonItem.SuperTip = "Import Client Data for a STITCH database."
+                    objRibbonItem.Tag = "SUD_STI"
+                    ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "Unlock Worksheet"
-                    gobjRibbonItem.Image = My.Resources.lock_open32
-                    gobjRibbonItem.ScreenTip = "Melviza Utilities"
-                    gobjRibbonItem.SuperTip = "Unlock the current Worksheet."
-                    gobjRibbonItem.Tag = "SUD_UWS"
-                    ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "Unlock Worksheet"
+                    objRibbonItem.Image = My.Resources.lock_open32
+                    objRibbonItem.ScreenTip = "Melviza Utilities"
+                    objRibbonItem.SuperTip = "Unlock the current Worksheet."
+                    objRibbonItem.Tag = "SUD_UWS"
+                    ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "Lock Worksheet"
-                    gobjRibbonItem.Image = My.Resources.lock32
-                    gobjRibbonItem.ScreenTip = "Melviza Utilities"
-                    gobjRibbonItem.SuperTip = "Lock the current Worksheet."
-                    gobjRibbonItem.Tag = "SUD_LWS"
-                    ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "Lock Worksheet"
+                    objRibbonItem.Image = My.Resources.lock32
+                    objRibbonItem.ScreenTip = "Melviza Utilities"
+                    objRibbonItem.SuperTip = "Lock the current Worksheet."
+                    objRibbonItem.Tag = "SUD_LWS"
+                    ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                    gobjRibbonItem.Label = "Workbook Properties"
-                    gobjRibbonItem.Image = My.Resources.houses32
-                    gobjRibbonItem.ScreenTip = "Workbook Properties"
-                    gobjRibbonItem.SuperTip = "View and correct a workbook's hidden properties."
-                    gobjRibbonItem.Tag = "SUD_PRP"
-                    ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                    objRibbonItem.Label = "Workbook Properties"
+                    objRibbonItem.Image = My.Resources.houses32
+                    objRibbonItem.ScreenTip = "Workbook Properties"
+                    objRibbonItem.SuperTip = "View and correct a workbook's hidden properties."
+                    objRibbonItem.Tag = "SUD_PRP"
+                    ddUtilitiesSupport.Items.Add(objRibbonItem)
 
                     ' Both sides are uppercased, so the database name match ignores case.
                     If gdl.Database.ToUpper = "EnergyBilling_LM".ToUpper Then
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Pridevel Usage from Database"
-                        gobjRibbonItem.Image = My.Resources.data_next16
-                        gobjRibbonItem.ScreenTip = "Pridevel Usage from Database"
-                        gobjRibbonItem.SuperTip = "Pridevel Usage from Database"
-                        gobjRibbonItem.Tag = "CDG_MTR"
-                        ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Pridevel Usage from Database"
+                        objRibbonItem.Image = My.Resources.data_next16
+                        objRibbonItem.ScreenTip = "Pridevel Usage from Database"
+                        objRibbonItem.SuperTip = "Pridevel Usage from Database"
+                        objRibbonItem.Tag = "CDG_MTR"
+                        ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Pridevel Usage from Drill"
-                        gobjRibbonItem.Image = My.Resources.astrologer32
-                        gobjRibbonItem.ScreenTip = "Pridevel Usage from Drill"
-                        gobjRibbonItem.SuperTip = "Pridevel Usage from Drill"
-                        gobjRibbonItem.Tag = "CDG_UDR"
-                        ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Pridevel Usage from Drill"
+                        objRibbonItem.Image = My.Resources.astrologer32
+                        objRibbonItem.ScreenTip = "Pridevel Usage from Drill"
+                        objRibbonItem.SuperTip = "Pridevel Usage from Drill"
+                        objRibbonItem.Tag = "CDG_UDR"
+                        ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Pridevel Meter Review - Stark"
-                        gobjRibbonItem.Image = My.Resources.control_panel32
-                        gobjRibbonItem.ScreenTip = "Pridevel Meter Review - Stark"
-                        gobjRibbonItem.SuperTip = "Pridevel Meter Review - Stark"
-                        gobjRibbonItem.Tag = "CDG_MRS"
-                        ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Pridevel Meter Review - Stark"
+                        objRibbonItem.Image = My.Resources.control_panel32
+                        objRibbonItem.ScreenTip = "Pridevel Meter Review - Stark"
+                        objRibbonItem.SuperTip = "Pridevel Meter Review - Stark"
+                        objRibbonItem.Tag = "CDG_MRS"
+                        ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Pridevel Meter Review - Billing"
-                        gobjRibbonItem.Image = My.Resources.symbol_pound16
-                        gobjRibbonItem.ScreenTip = "Pridevel Meter Review - Billing"
-                        gobjRibbonItem.SuperTip = "Pridevel Meter Review - Billing"
-                        gobjRibbonItem.Tag = "CDG_MRB"
-                        ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Pridevel Meter Review - Billing"
+                        objRibbonItem.Image = My.Resources.symbol_pound16
+                        objRibbonItem.ScreenTip = "Pridevel Meter Review - Billing"
+                        objRibbonItem.SuperTip = "Pridevel Meter Review - Billing"
+                        objRibbonItem.Tag = "CDG_MRB"
+                        ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Pridevel Meter Review - Analysis"
-                        gobjRibbonItem.Image = My.Resources.symbol_sum32
-                        gobjRibbonItem.ScreenTip = "Pridevel Meter Review - Analysis"
-                        gobjRibbonItem.SuperTip = "Pridevel Meter Review - Analysis"
-                        gobjRibbonItem.Tag = "CDG_MRA"
-                        ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Pridevel Meter Review - Analysis"
+                        objRibbonItem.Image = My.Resources.symbol_sum32
+                        objRibbonItem.ScreenTip = "Pridevel Meter Review - Analysis"
+                        objRibbonItem.SuperTip = "Pridevel Meter Review - Analysis"
+                        objRibbonItem.Tag = "CDG_MRA"
+                        ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Pridevel Meter Review - Report"
-                        gobjRibbonItem.Image = My.Resources.table_row_add32
-                        gobjRibbonItem.ScreenTip = "Pridevel Meter Review - Report"
-                        gobjRibbonItem.SuperTip = "Pridevel Meter Review - Report"
-                        gobjRibbonItem.Tag = "CDG_MRR"
-                        ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Pridevel Meter Review - Report"
+                        objRibbonItem.Image = My.Resources.table_row_add32
+                        objRibbonItem.ScreenTip = "Pridevel Meter Review - Report"
+                        objRibbonItem.SuperTip = "Pridevel Meter Review - Report"
+                        objRibbonItem.Tag = "CDG_MRR"
+                        ddUtilitiesSupport.Items.Add(objRibbonItem)
 
                     End If
 
@@ -270,21 +270,21 @@ Partial Public Class ribMain
 
                         ' This CDG_MTR item duplicates the one in the block above. A single
                         ' database name cannot match both blocks, so it is added at most once.
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Pridevel Usage from Database"
-                        gobjRibbonItem.Image = My.Resources.data_next16
-                        gobjRibbonItem.ScreenTip = "Pridevel Usage from Database"
-                        gobjRibbonItem.SuperTip = "Pridevel Usage from Database"
-                        gobjRibbonItem.Tag = "CDG_MTR"
-                        ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Pridevel Usage from Database"
+                        objRibbonItem.Image = My.Resources.data_next16
+                        objRibbonItem.ScreenTip = "Pridevel Usage from Database"
+                        objRibbonItem.SuperTip = "Pridevel Usage from Database"
+                        objRibbonItem.Tag = "CDG_MTR"
+                        ddUtilitiesSupport.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Cyvonix HALO"
-                        gobjRibbonItem.Image = My.Resources.import32
-                        gobjRibbonItem.ScreenTip = "Cyvonix HALO"
-                        gobjRibbonItem.SuperTip = "Import HALO Import and Reporting"
-                        gobjRibbonItem.Tag = "HTM_HLO"
-                        ddUtilitiesSupport.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Cyvonix HALO"
+                        objRibbonItem.Image = My.Resources.import32
+                        objRibbonItem.ScreenTip = "Cyvonix HALO"
+                        objRibbonItem.SuperTip = "Import HALO Import and Reporting"
+                        objRibbonItem.Tag = "HTM_HLO"
+                        ddUtilitiesSupport.Items.Add(objRibbonItem)
 
                     End If
 
@@ -297,66 +297,66 @@ Partial Public Class ribMain
                     ' Group numbers map to menus through the Select Case.
                     ' mintUtilitySecurityGroupCount decides how many of them are built, so a count
                     ' of 1 builds SysAdmin only.
-                    For gintGroup = 1 To mintUtilitySecurityGroupCount
-                        Select Case gintGroup
+                    For intGroup = 1 To mintUtilitySecurityGroupCount
+                        Select Case intGroup
                             Case 1
-                                gstrMenu = "SysAdmin"
-                                gobjRibbonMenu = ddUtilitiesSysAdmin
-                                gstrMenuTitle = "Select Admin Utility"
-                                gstrMenuSubTitle = "Select a system admin utility to run. What you see depends on your login, your licence and the database selected."
+                                strMenu = "SysAdmin"
+                                objRibbonMenu = ddUtilitiesSysAdmin
+                                strMenuTitle = "Select Admin Utility"
+                                strMenuSubTitle = "Select a system admin utility to run. What you see depends on your login, your licence and the database selected."
 
                             Case 2
-                                gstrMenu = "Import"
-                                gobjRibbonMenu = ddUtilitiesData
-                                gstrMenuTitle = "Select Data Utlity"
-                                gstrMenuSubTitle = "Select a data utility to run. What you see depends on your login, your licence and the database selected."
+                                strMenu = "Import"
+                                objRibbonMenu = ddUtilitiesData
+                                strMenuTitle = "Select Data Utlity"
+                                strMenuSubTitle = "Select a data utility to run. What you see depends on your login, your licence and the database selected."
 
                         End Select
                         ' A group can be filled in two ways. If it is listed in
                         ' mdtMenuPermissions, every report returned for the group is added, with
                         ' only the licence check. If it is not listed, reports come from
                         ' mdtReports and each needs its own entry in mdtReportPermissions.
-                        If gstrMenu <> "" Then
+                        If strMenu <> "" Then
                             'Deal with normal version of menus
-                            Dim gblnMenuAllowed As Boolean = False
+                            Dim blnMenuAllowed As Boolean = False
                             If mdtMenuPermissions Is Nothing = False Then
                                 ' A single matching REPORT_GROUP row is enough to allow the whole
                                 ' group.
                                 For gintRow As Short = 0 To mdtMenuPermissions.Rows.Count - 1
-                                    If mdtMenuPermissions.Rows(gintRow).Item("REPORT_GROUP") = gstrMenu Then
-                                        gblnMenuAllowed = True
+                                    If mdtMenuPermissions.Rows(gintRow).Item("REPORT_GROUP") = strMenu Then
+                                        blnMenuAllowed = True
                                         Exit For
                                     End If
                                 Next
                             End If
-                            If gblnMenuAllowed = True Then
+                            If blnMenuAllowed = True Then
                                 ' mdtReportsInGroup is a class field and is overwritten for each
                                 ' allowed group, so afterwards it holds the last group's result.
-                                mdtReportsInGroup = clsFenbeNixDmSecurity.GetReportsInGroup(gdl, gstrMenu)
+                                mdtReportsInGroup = clsFenbeNixDmSecurity.GetReportsInGroup(gdl, strMenu)
                                 If mdtReportsInGroup Is Nothing = False Then
                                     ' An empty or missing result adds nothing, so the menu stays
                                     ' empty and disabled.
                                     If mdtReportsInGroup.Rows.Count > 0 Then
-                                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                                        gobjRibbonItem.Label = gstrFirstItemTitle
-                                        gobjRibbonItem.ScreenTip = gstrMenuTitle
-                                        gobjRibbonItem.SuperTip = gstrMenuSubTitle
+                                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                                        objRibbonItem.Label = strFirstItemTitle
+                                        objRibbonItem.ScreenTip = strMenuTitle
+                                        objRibbonItem.SuperTip = strMenuSubTitle
                                         ' The placeholder is added before the licence filter runs.
                                         ' If every row in the group needs a licence the user
                                         ' lacks, the menu holds only the placeholder and the final
                                         ' count check disables it.
-                                        gobjRibbonItem.Tag = "XXX"
-                                        gobjRibbonMenu.Items.Add(gobjRibbonItem)
-                                        For Each gdrReportRow As DataRow In mdtReportsInGroup.Rows
+                                        objRibbonItem.Tag = "XXX"
+                                        objRibbonMenu.Items.Add(objRibbonItem)
+                                        For Each drReportRow As DataRow In mdtReportsInGroup.Rows
                                             ' Or evaluates both sides, so LICENCE_REQD is read on
                                             ' every row even when mblnDMLicence is True.
-                                            If mblnDMLicence = True Or gdrReportRow("LICENCE_REQD") = False Then
-                                                AddReportToMenu(gobjRibbonMenu, _
-                                                                CStr(gdrReportRow("ICON_NAME")), _
-                                                                CStr(gdrReportRow("REPORT_CODE")), _
-                                                                CStr(gdrReportRow("MENU_TEXT")), _
-                                                                CStr(gdrReportRow("MENU_TIP")), _
-                                                                CBool(gdrReportRow("DREAM_REQD")), _
+                                            If mblnDMLicence = True Or drReportRow("LICENCE_REQD") = False Then
+                                                AddReportToMenu(objRibbonMenu, _
+                                                                CStr(drReportRow("ICON_NAME")), _
+                                                                CStr(drReportRow("REPORT_CODE")), _
+                                                                CStr(drReportRow("MENU_TEXT")), _
+                                                                CStr(drReportRow("MENU_TIP")), _
+                                                                CBool(drReportRow("DREAM_REQD")), _
                                                                 "")
                                             End If
                                         Next
@@ -368,27 +368,27 @@ Partial Public Class ribMain
 
                                 ' A fresh view over mdtReports is built for each group, so filters
                                 ' from earlier groups do not carry over.
-                                gdvReports = New DataView(mdtReports)
-                                ' The filter is built by concatenation. It works because gstrMenu
+                                dvReports = New DataView(mdtReports)
+                                ' The filter is built by concatenation. It works because strMenu
                                 ' only takes the fixed literals from the Select Case, and a group
                                 ' name containing an apostrophe would break the filter expression.
-                                gdvReports.RowFilter = "REPORT_GROUP = '" & gstrMenu & "'"
+                                dvReports.RowFilter = "REPORT_GROUP = '" & strMenu & "'"
 
                                 ' The placeholder is added only when the group has at least one
                                 ' row before the permission and licence filters.
-                                If gdvReports.Count > 0 Then
-                                    gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                                    gobjRibbonItem.Label = gstrFirstItemTitle
-                                    gobjRibbonItem.ScreenTip = gstrMenuTitle
-                                    gobjRibbonItem.SuperTip = gstrMenuTitle
-                                    gobjRibbonItem.Tag = "XXX"
-                                    gobjRibbonMenu.Items.Add(gobjRibbonItem)
+                                If dvReports.Count > 0 Then
+                                    objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                                    objRibbonItem.Label = strFirstItemTitle
+                                    objRibbonItem.ScreenTip = strMenuTitle
+                                    objRibbonItem.SuperTip = strMenuTitle
+                                    objRibbonItem.Tag = "XXX"
+                                    objRibbonMenu.Items.Add(objRibbonItem)
 
-                                    For Each gdrReportRow As DataRowView In gdvReports
+                                    For Each drReportRow As DataRowView In dvReports
 
                                         ' The empty Then branch means reports without an entry in
                                         ' mdtReportPermissions are skipped.
-                                        If PermissionIsInTable(mdtReportPermissions, CStr(gdrReportRow("REPORT_CODE"))) Then
+                                        If PermissionIsInTable(mdtReportPermissions, CStr(drReportRow("REPORT_CODE"))) Then
                                         Else
                                             Continue For
                                         End If
@@ -398,7 +398,7 @@ Partial Public Class ribMain
                                         ' above and the report groups below add reports without
                                         ' this check.
                                         If gdl.DreamVersion > 0 Then
-                                            If gdrReportRow("STANDALONE") = 1 Then
+                                            If drReportRow("STANDALONE") = 1 Then
                                                 'For Dream update, don't add those reports which are not in Dream versions yet
                                                 Continue For
                                             End If
@@ -406,13 +406,13 @@ Partial Public Class ribMain
 
                                         ' Unlicensed users still see reports whose LICENCE_REQD is
                                         ' False.
-                                        If mblnDMLicence = True Or gdrReportRow("LICENCE_REQD") = False Then
-                                            AddReportToMenu(gobjRibbonMenu, _
-                                                            CStr(gdrReportRow("ICON_NAME")), _
-                                                            CStr(gdrReportRow("REPORT_CODE")), _
-                                                            CStr(gdrReportRow("MENU_TEXT")), _
-                                                            CStr(gdrReportRow("MENU_TIP")), _
-                                                            CBool(gdrReportRow("DREAM_REQD")), _
+                                        If mblnDMLicence = True Or drReportRow("LICENCE_REQD") = False Then
+                                            AddReportToMenu(objRibbonMenu, _
+                                                            CStr(drReportRow("ICON_NAME")), _
+                                                            CStr(drReportRow("REPORT_CODE")), _
+                                                            CStr(drReportRow("MENU_TEXT")), _
+                                                            CStr(drReportRow("MENU_TIP")), _
+                                                            CBool(drReportRow("DREAM_REQD")), _
                                                             "")
                                         End If
 
@@ -424,7 +424,7 @@ Partial Public Class ribMain
                     Next
 
                 Catch ex As Exception
-                    MessageBox.Show("An error occurred building the utility menus:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show("An error occurred building the utility menus:" & vbNewLine & ex.Message, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                 End Try
 
@@ -432,88 +432,88 @@ Partial Public Class ribMain
 
                     ' Groups 1 to 8 fill report menus and group 9 only gathers permissions. The
                     ' loop count decides how many of them run.
-                    For gintGroup = 1 To mintSecurityGroupCount
-                        Select Case gintGroup
+                    For intGroup = 1 To mintSecurityGroupCount
+                        Select Case intGroup
                             Case 1
-                                gstrMenu = "Operations"
-                                ' Each case also switches gobjRibbonMenu. Case 9 leaves it
+                                strMenu = "Operations"
+                                ' Each case also switches objRibbonMenu. Case 9 leaves it
                                 ' pointing at the previous menu, but the Permissions branch never
                                 ' uses it.
-                                gobjRibbonMenu = ddOperations
-                                gstrMenuTitle = "Select Operations Report"
+                                objRibbonMenu = ddOperations
+                                strMenuTitle = "Select Operations Report"
 
                             Case 2
-                                gstrMenu = "Analysis"
-                                gobjRibbonMenu = ddAnalysis
-                                gstrMenuTitle = "Select Analysis Report"
+                                strMenu = "Analysis"
+                                objRibbonMenu = ddAnalysis
+                                strMenuTitle = "Select Analysis Report"
 
                             Case 3
-                                gstrMenu = "Items"
-                                gobjRibbonMenu = ddItems
-                                gstrMenuTitle = "Select Items Report"
+                                strMenu = "Items"
+                                objRibbonMenu = ddItems
+                                strMenuTitle = "Select Items Report"
 
 
                             Case 4
-                                gstrMenu = "Stock"
-                                gobjRibbonMenu = ddStock
-                                gstrMenuTitle = "Select Stock Report"
+                                strMenu = "Stock"
+                                objRibbonMenu = ddStock
+                                strMenuTitle = "Select Stock Report"
 
                             Case 5
-                                gstrMenu = "Replenishment"
-                                gobjRibbonMenu = ddReplenishment
-                                gstrMenuTitle = "Select Replenishment Report"
+                                strMenu = "Replenishment"
+                                objRibbonMenu = ddReplenishment
+                                strMenuTitle = "Select Replenishment Report"
 
 
                             Case 6
-                                gstrMenu = "Listings"
-                                gobjRibbonMenu = ddListings
-                                gstrMenuTitle = "Select Listing Report"
+                                strMenu = "Listings"
+                                objRibbonMenu = ddListings
+                                strMenuTitle = "Select Listing Report"
 
 
                             Case 7
-                                gstrMenu = "Bespoke"
-                                gobjRibbonMenu = ddBespoke
-                                gstrMenuTitle = "Select Company-specific Report"
+                                strMenu = "Bespoke"
+                                objRibbonMenu = ddBespoke
+                                strMenuTitle = "Select Company-specific Report"
 
                             Case 8
-                                gstrMenu = "DKUtilities"
-                                gobjRibbonMenu = ddDKUtilities
-                                gstrMenuTitle = "Select Dynamic Kitting Utility"
+                                strMenu = "DKUtilities"
+                                objRibbonMenu = ddDKUtilities
+                                strMenuTitle = "Select Dynamic Kitting Utility"
 
                             ' This reads rows of mdtReports whose REPORT_GROUP is "Permissions"
                             ' and needs no matching ribbon menu.
                             Case 9
                                 'This simulates the old user permissions table.
 
-                                gstrMenu = "Permissions"
+                                strMenu = "Permissions"
 
                         End Select
-                        If gstrMenu <> "" Then
+                        If strMenu <> "" Then
 
                             ' Permissions is not a menu. It only collects the permitted report
                             ' codes of this group into gstrDMPermissions, and it adds no
                             ' placeholder and no ribbon items.
-                            If gstrMenu = "Permissions" Then
+                            If strMenu = "Permissions" Then
 
                                 ' The counter starts at -1 so the first match redimensions the
                                 ' array to (0). For example, three permitted codes fill indexes 0
                                 ' to 2. If nothing matches, gstrDMPermissions is not redimensioned
                                 ' here and keeps what it held before.
-                                Dim gintCurrentPermissions As Integer = -1
-                                gdvReports = New DataView(mdtReports)
-                                gdvReports.RowFilter = "REPORT_GROUP = '" & gstrMenu & "'"
+                                Dim intCurrentPermissions As Integer = -1
+                                dvReports = New DataView(mdtReports)
+                                dvReports.RowFilter = "REPORT_GROUP = '" & strMenu & "'"
 
-                                If gdvReports.Count > 0 Then
+                                If dvReports.Count > 0 Then
 
-                                    For Each gdrReportRow As DataRowView In gdvReports
+                                    For Each drReportRow As DataRowView In dvReports
 
-                                        If PermissionIsInTable(mdtReportPermissions, CStr(gdrReportRow("REPORT_CODE"))) Then
-                                            gintCurrentPermissions += 1
+                                        If PermissionIsInTable(mdtReportPermissions, CStr(drReportRow("REPORT_CODE"))) Then
+                                            intCurrentPermissions += 1
                                             ' ReDim Preserve copies the array on every match,
                                             ' which keeps earlier codes in place as the array
                                             ' grows by one.
-                                            ReDim Preserve gstrDMPermissions(gintCurrentPermissions)
-                                            gstrDMPermissions(gintCurrentPermissions) = CStr(gdrReportRow("REPORT_CODE"))
+                                            ReDim Preserve gstrDMPermissions(intCurrentPermissions)
+                                            gstrDMPermissions(intCurrentPermissions) = CStr(drReportRow("REPORT_CODE"))
                                         End If
 
                                     Next
@@ -522,36 +522,36 @@ Partial Public Class ribMain
                             Else
 
                                 'Deal with normal version of menus
-                                Dim gblnMenuAllowed As Boolean = False
+                                Dim blnMenuAllowed As Boolean = False
                                 ' Same two-way choice as in the utility loop: a menu permission
                                 ' bypasses the per-report permission check.
                                 If mdtMenuPermissions Is Nothing = False Then
                                     For gintRow As Short = 0 To mdtMenuPermissions.Rows.Count - 1
-                                        If mdtMenuPermissions.Rows(gintRow).Item("REPORT_GROUP") = gstrMenu Then
-                                            gblnMenuAllowed = True
+                                        If mdtMenuPermissions.Rows(gintRow).Item("REPORT_GROUP") = strMenu Then
+                                            blnMenuAllowed = True
                                             Exit For
                                         End If
                                     Next
                                 End If
-                                If gblnMenuAllowed = True Then
+                                If blnMenuAllowed = True Then
 
-                                    mdtReportsInGroup = clsFenbeNixDmSecurity.GetReportsInGroup(gdl, gstrMenu)
+                                    mdtReportsInGroup = clsFenbeNixDmSecurity.GetReportsInGroup(gdl, strMenu)
                                     If mdtReportsInGroup Is Nothing = False Then
                                         If mdtReportsInGroup.Rows.Count > 0 Then
-                                            gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                                            gobjRibbonItem.Label = gstrFirstItemTitle
-                                            gobjRibbonItem.ScreenTip = gstrMenuTitle
-                                            gobjRibbonItem.SuperTip = gstrMenuTitle
-                                            gobjRibbonItem.Tag = "XXX"
-                                            gobjRibbonMenu.Items.Add(gobjRibbonItem)
-                                            For Each gdrReportRow As DataRow In mdtReportsInGroup.Rows
-                                                If mblnDMLicence = True Or gdrReportRow("LICENCE_REQD") = False Then
-                                                    AddReportToMenu(gobjRibbonMenu, _
-                                                                    CStr(gdrReportRow("ICON_NAME")), _
-                                                                    CStr(gdrReportRow("REPORT_CODE")), _
-                                                                    CStr(gdrReportRow("MENU_TEXT")), _
-                                                                    CStr(gdrReportRow("MENU_TIP")), _
-                                                                    CBool(gdrReportRow("DREAM_REQD")), _
+                                            objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                                            objRibbonItem.Label = strFirstItemTitle
+                                            objRibbonItem.ScreenTip = strMenuTitle
+                                            objRibbonItem.SuperTip = strMenuTitle
+                                            objRibbonItem.Tag = "XXX"
+                                            objRibbonMenu.Items.Add(objRibbonItem)
+                                            For Each drReportRow As DataRow In mdtReportsInGroup.Rows
+                                                If mblnDMLicence = True Or drReportRow("LICENCE_REQD") = False Then
+                                                    AddReportToMenu(objRibbonMenu, _
+                                                                    CStr(drReportRow("ICON_NAME")), _
+                                                                    CStr(drReportRow("REPORT_CODE")), _
+                                                                    CStr(drReportRow("MENU_TEXT")), _
+                                                                    CStr(drReportRow("MENU_TIP")), _
+                                                                    CBool(drReportRow("DREAM_REQD")), _
                                                                     "")
                                                 End If
                                             Next
@@ -563,32 +563,32 @@ Partial Public Class ribMain
 
                                     ' This per-report path has no STANDALONE filter, unlike the
                                     ' utility loop.
-                                    gdvReports = New DataView(mdtReports)
-                                    gdvReports.RowFilter = "REPORT_GROUP = '" & gstrMenu & "'"
+                                    dvReports = New DataView(mdtReports)
+                                    dvReports.RowFilter = "REPORT_GROUP = '" & strMenu & "'"
 
-                                    If gdvReports.Count > 0 Then
-                                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                                        gobjRibbonItem.Label = gstrFirstItemTitle
-                                        gobjRibbonItem.ScreenTip = gstrMenuTitle
-                                        gobjRibbonItem.SuperTip = gstrMenuTitle
-                                        gobjRibbonItem.Tag = "XXX"
-                                        gobjRibbonMenu.Items.Add(gobjRibbonItem)
+                                    If dvReports.Count > 0 Then
+                                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                                        objRibbonItem.Label = strFirstItemTitle
+                                        objRibbonItem.ScreenTip = strMenuTitle
+                                        objRibbonItem.SuperTip = strMenuTitle
+                                        objRibbonItem.Tag = "XXX"
+                                        objRibbonMenu.Items.Add(objRibbonItem)
 
-                                        For Each gdrReportRow As DataRowView In gdvReports
+                                        For Each drReportRow As DataRowView In dvReports
 
                                             'Ignore non-permissioned reports
-                                            If PermissionIsInTable(mdtReportPermissions, CStr(gdrReportRow("REPORT_CODE"))) Then
+                                            If PermissionIsInTable(mdtReportPermissions, CStr(drReportRow("REPORT_CODE"))) Then
                                             Else
                                                 Continue For
                                             End If
 
-                                            If mblnDMLicence = True Or gdrReportRow("LICENCE_REQD") = False Then
-                                                AddReportToMenu(gobjRibbonMenu, _
-                                                                CStr(gdrReportRow("ICON_NAME")), _
-                                                                CStr(gdrReportRow("REPORT_CODE")), _
-                                                                CStr(gdrReportRow("MENU_TEXT")), _
-                                                                CStr(gdrReportRow("MENU_TIP")), _
-                                                                CBool(gdrReportRow("DREAM_REQD")), _
+                                            If mblnDMLicence = True Or drReportRow("LICENCE_REQD") = False Then
+                                                AddReportToMenu(objRibbonMenu, _
+                                                                CStr(drReportRow("ICON_NAME")), _
+                                                                CStr(drReportRow("REPORT_CODE")), _
+                                                                CStr(drReportRow("MENU_TEXT")), _
+                                                                CStr(drReportRow("MENU_TIP")), _
+                                                                CBool(drReportRow("DREAM_REQD")), _
                                                                 "")
                                             End If
 
@@ -605,7 +605,7 @@ Partial Public Class ribMain
                     Next
 
                 Catch ex As Exception
-                    MessageBox.Show("An error occurred building the report menus:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    MessageBox.Show("An error occurred building the report menus:" & vbNewLine & ex.Message, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                 End Try
 
@@ -617,192 +617,192 @@ Partial Public Class ribMain
                         'Moved out of traderaccess because permission to janice should be controlled by janice security if possible
                         If clsJaniceLookups.UserHasRole(gcJaniceUserGroup, gcSecondaryJaniceUserGroup, gcJaniceEmployee, "SystemAdmin") Or _
                             clsJaniceLookups.UserHasRole(gcJaniceUserGroup, gcSecondaryJaniceUserGroup, gcJaniceEmployee, "SalesManagement") Or _
-                            clsJaniceLookups.UserHasRole(gcJaniceUserGroup, gcSecondaryJaniceUserGroup, gcJaniceEmployee, "ViewWorkload") Then gblnJaniceRelatedUser = True
+                            clsJaniceLookups.UserHasRole(gcJaniceUserGroup, gcSecondaryJaniceUserGroup, gcJaniceEmployee, "ViewWorkload") Then blnJaniceRelatedUser = True
 
                         ' Support users are treated as Janice-related, which gives them the Log,
                         ' Magic Numbers and Report Wizard items without any Janice role.
                         If mblnSupportUser Then
-                            gblnJaniceRelatedUser = True 'Needed for the following line calling the log report to be visible (FIRE-998)
+                            blnJaniceRelatedUser = True 'Needed for the following line calling the log report to be visible (FIRE-998)
                         End If
 
                         ' This placeholder is added first so the ddJanice.Items.Count > 1 check
                         ' further down treats only real reports as content.
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "<Select Report>"
-                        gobjRibbonItem.ScreenTip = "Select Janice Report"
-                        gobjRibbonItem.SuperTip = "Select Janice Report"
-                        gobjRibbonItem.Tag = "XXX"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "<Select Report>"
+                        objRibbonItem.ScreenTip = "Select Janice Report"
+                        objRibbonItem.SuperTip = "Select Janice Report"
+                        objRibbonItem.Tag = "XXX"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Boris to Janice Report"
-                        gobjRibbonItem.Image = My.Resources.pda2_out32
-                        gobjRibbonItem.ScreenTip = "Boris to Janice Import Report"
-                        gobjRibbonItem.SuperTip = "Boris to Janice Import Report - same as in Janice"
-                        gobjRibbonItem.Tag = "JAN_B2J"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Boris to Janice Report"
+                        objRibbonItem.Image = My.Resources.pda2_out32
+                        objRibbonItem.ScreenTip = "Boris to Janice Import Report"
+                        objRibbonItem.SuperTip = "Boris to Janice Import Report - same as in Janice"
+                        objRibbonItem.Tag = "JAN_B2J"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Costed Whereabouts Report"
-                        gobjRibbonItem.Image = My.Resources.calendar_3132
-                        gobjRibbonItem.ScreenTip = "Costed Whereabouts/Beenabouts for a week"
-                        ' gstrMenuSubTitle is reused here as a buffer for long SuperTip text. It
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Costed Whereabouts Report"
+                        objRibbonItem.Image = My.Resources.calendar_3132
+                        objRibbonItem.ScreenTip = "Costed Whereabouts/Beenabouts for a week"
+                        ' strMenuSubTitle is reused here as a buffer for long SuperTip text. It
                         ' is overwritten each time, so the utility-loop value it held earlier is
                         ' discarded.
-                        gstrMenuSubTitle = "For future weeks, this report just shows the planned work, but for past weeks it shows the planned work and other work completed that week."
-                        gstrMenuSubTitle &= " In both cases the 'approved for invoice' value is included for valuation purposes."
-                        gstrMenuSubTitle &= " It does not include work approved for invoicing in the selected week which was completed in earlier weeks."
-                        gobjRibbonItem.SuperTip = gstrMenuSubTitle
-                        gobjRibbonItem.Tag = "JAN_CWA"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        strMenuSubTitle = "For future weeks, this report just shows the planned work, but for past weeks it shows the planned work and other work completed that week."
+                        strMenuSubTitle &= " In both cases the 'approved for invoice' value is included for valuation purposes."
+                        strMenuSubTitle &= " It does not include work approved for invoicing in the selected week which was completed in earlier weeks."
+                        objRibbonItem.SuperTip = strMenuSubTitle
+                        objRibbonItem.Tag = "JAN_CWA"
+                        ddJanice.Items.Add(objRibbonItem)
 
                         ' The Fibre Spreadsheet Base report is offered to support users only. The
                         ' other Janice reports outside the role check go to every connected user.
                         If mblnSupportUser Then
 
-                            gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                            gobjRibbonItem.Label = "Fibre Spreadsheet Base"
-                            gobjRibbonItem.Image = My.Resources.data_yellow16
-                            gobjRibbonItem.ScreenTip = "Fibre Spreadsheet Base Report"
-                            gstrMenuSubTitle = "Fibre Spreadsheet Base Report"
-                            gobjRibbonItem.SuperTip = gstrMenuSubTitle
-                            gobjRibbonItem.Tag = "JAN_FSS"
-                            ddJanice.Items.Add(gobjRibbonItem)
+                            objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                            objRibbonItem.Label = "Fibre Spreadsheet Base"
+                            objRibbonItem.Image = My.Resources.data_yellow16
+                            objRibbonItem.ScreenTip = "Fibre Spreadsheet Base Report"
+                            strMenuSubTitle = "Fibre Spreadsheet Base Report"
+                            objRibbonItem.SuperTip = strMenuSubTitle
+                            objRibbonItem.Tag = "JAN_FSS"
+                            ddJanice.Items.Add(objRibbonItem)
 
                         End If
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Delays Report"
-                        gobjRibbonItem.Image = My.Resources.trafficlight_yellow32
-                        gobjRibbonItem.ScreenTip = "Delays Report"
-                        gobjRibbonItem.SuperTip = "Delays Report"
-                        gobjRibbonItem.Tag = "JAN_DEL"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Delays Report"
+                        objRibbonItem.Image = My.Resources.trafficlight_yellow32
+                        objRibbonItem.ScreenTip = "Delays Report"
+                        objRibbonItem.SuperTip = "Delays Report"
+                        objRibbonItem.Tag = "JAN_DEL"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Finance Beenabouts Report"
-                        gobjRibbonItem.Image = My.Resources.calendar_732
-                        gobjRibbonItem.ScreenTip = "Finance dept Whereabouts/Beenabouts report"
-                        gstrMenuSubTitle = "This whereabouts/beenabouts report is a finance department report. It can be run for a customer,"
-                        gstrMenuSubTitle &= " or for all customers. It is the same report as on the original whereabouts screen in Janice 2.0"
-                        gobjRibbonItem.SuperTip = gstrMenuSubTitle
-                        gobjRibbonItem.Tag = "JAN_WAC"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Finance Beenabouts Report"
+                        objRibbonItem.Image = My.Resources.calendar_732
+                        objRibbonItem.ScreenTip = "Finance dept Whereabouts/Beenabouts report"
+                        strMenuSubTitle = "This whereabouts/beenabouts report is a finance department report. It can be run for a customer,"
+                        strMenuSubTitle &= " or for all customers. It is the same report as on the original whereabouts screen in Janice 2.0"
+                        objRibbonItem.SuperTip = strMenuSubTitle
+                        objRibbonItem.Tag = "JAN_WAC"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Job Costings Report"
-                        gobjRibbonItem.Image = My.Resources.hardhat32
-                        gobjRibbonItem.ScreenTip = "Job Costings Report"
-                        gobjRibbonItem.SuperTip = "Job Costings Report"
-                        gobjRibbonItem.Tag = "JAN_JCR"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Job Costings Report"
+                        objRibbonItem.Image = My.Resources.hardhat32
+                        objRibbonItem.ScreenTip = "Job Costings Report"
+                        objRibbonItem.SuperTip = "Job Costings Report"
+                        objRibbonItem.Tag = "JAN_JCR"
+                        ddJanice.Items.Add(objRibbonItem)
 
                         ' Log Report and Magic Numbers are shown only to users with one of the
                         ' three Janice roles or to support users.
-                        If gblnJaniceRelatedUser Then
-                            gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                            gobjRibbonItem.Label = "Log Report"
-                            gobjRibbonItem.Image = My.Resources.history232
-                            gobjRibbonItem.ScreenTip = "Change Log Report"
-                            gobjRibbonItem.SuperTip = "Change Log Report - same as in Janice"
-                            gobjRibbonItem.Tag = "JAN_LOG"
-                            ddJanice.Items.Add(gobjRibbonItem)
+                        If blnJaniceRelatedUser Then
+                            objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                            objRibbonItem.Label = "Log Report"
+                            objRibbonItem.Image = My.Resources.history232
+                            objRibbonItem.ScreenTip = "Change Log Report"
+                            objRibbonItem.SuperTip = "Change Log Report - same as in Janice"
+                            objRibbonItem.Tag = "JAN_LOG"
+                            ddJanice.Items.Add(objRibbonItem)
 
-                            gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                            gobjRibbonItem.Label = "Magic Numbers Report"
-                            gobjRibbonItem.Image = My.Resources.magic_wand232
-                            gobjRibbonItem.ScreenTip = "Magic Numbers Report"
-                            gobjRibbonItem.SuperTip = "Magic Numbers Report - same as in Janice"
-                            gobjRibbonItem.Tag = "JAN_MGN"
-                            ddJanice.Items.Add(gobjRibbonItem)
+                            objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                            objRibbonItem.Label = "Magic Numbers Report"
+                            objRibbonItem.Image = My.Resources.magic_wand232
+                            objRibbonItem.ScreenTip = "Magic Numbers Report"
+                            objRibbonItem.SuperTip = "Magic Numbers Report - same as in Janice"
+                            objRibbonItem.Tag = "JAN_MGN"
+                            ddJanice.Items.Add(objRibbonItem)
                         End If
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "New Contracts Report"
-                        gobjRibbonItem.Image = My.Resources.document_new32
-                        gobjRibbonItem.ScreenTip = "New Contracts Report"
-                        gobjRibbonItem.SuperTip = "New Contracts Report"
-                        gobjRibbonItem.Tag = "JAN_NCR"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "New Contracts Report"
+                        objRibbonItem.Image = My.Resources.document_new32
+                        objRibbonItem.ScreenTip = "New Contracts Report"
+                        objRibbonItem.SuperTip = "New Contracts Report"
+                        objRibbonItem.Tag = "JAN_NCR"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Order Bank Report"
-                        gobjRibbonItem.Image = My.Resources.piggy_bank32
-                        gobjRibbonItem.ScreenTip = "Order Bank Report"
-                        gobjRibbonItem.SuperTip = "Order Bank Report, with oiptions to report by customer, contract or contract line item"
-                        gobjRibbonItem.Tag = "JAN_OBR"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Order Bank Report"
+                        objRibbonItem.Image = My.Resources.piggy_bank32
+                        objRibbonItem.ScreenTip = "Order Bank Report"
+                        objRibbonItem.SuperTip = "Order Bank Report, with oiptions to report by customer, contract or contract line item"
+                        objRibbonItem.Tag = "JAN_OBR"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Project by Age Report"
-                        gobjRibbonItem.Image = My.Resources.chart_gantt32
-                        gobjRibbonItem.ScreenTip = "Project by Age Report"
-                        gobjRibbonItem.SuperTip = "Project by Age Report - splits project values into the month of the contract date"
-                        gobjRibbonItem.Tag = "JAN_PBA"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Project by Age Report"
+                        objRibbonItem.Image = My.Resources.chart_gantt32
+                        objRibbonItem.ScreenTip = "Project by Age Report"
+                        objRibbonItem.SuperTip = "Project by Age Report - splits project values into the month of the contract date"
+                        objRibbonItem.Tag = "JAN_PBA"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Plan Type by Month Report"
-                        gobjRibbonItem.Image = My.Resources.calendar_preferences32
-                        gobjRibbonItem.ScreenTip = "Plan Type by Month Report"
-                        gobjRibbonItem.SuperTip = "Plan Type by Month Report, based on a modified script from the wizard report"
-                        gobjRibbonItem.Tag = "JAN_PTM"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Plan Type by Month Report"
+                        objRibbonItem.Image = My.Resources.calendar_preferences32
+                        objRibbonItem.ScreenTip = "Plan Type by Month Report"
+                        objRibbonItem.SuperTip = "Plan Type by Month Report, based on a modified script from the wizard report"
+                        objRibbonItem.Tag = "JAN_PTM"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "SMS Report"
-                        gobjRibbonItem.Image = My.Resources.sms32
-                        gobjRibbonItem.ScreenTip = "SMS Report"
-                        gobjRibbonItem.SuperTip = "SMS Messages Sent Report - same as in Janice"
-                        gobjRibbonItem.Tag = "JAN_SMS"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "SMS Report"
+                        objRibbonItem.Image = My.Resources.sms32
+                        objRibbonItem.ScreenTip = "SMS Report"
+                        objRibbonItem.SuperTip = "SMS Messages Sent Report - same as in Janice"
+                        objRibbonItem.Tag = "JAN_SMS"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Timesheet Report"
-                        gobjRibbonItem.Image = My.Resources.stopwatch32
-                        gobjRibbonItem.ScreenTip = "Timesheet Report"
-                        gobjRibbonItem.SuperTip = "Timesheet Report"
-                        gobjRibbonItem.Tag = "JAN_TIM"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Timesheet Report"
+                        objRibbonItem.Image = My.Resources.stopwatch32
+                        objRibbonItem.ScreenTip = "Timesheet Report"
+                        objRibbonItem.SuperTip = "Timesheet Report"
+                        objRibbonItem.Tag = "JAN_TIM"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "User Report"
-                        gobjRibbonItem.Image = My.Resources.users32
-                        gobjRibbonItem.ScreenTip = "User Report"
-                        gobjRibbonItem.SuperTip = "Report on Janice uisers/employees"
-                        gobjRibbonItem.Tag = "JAN_USR"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "User Report"
+                        objRibbonItem.Image = My.Resources.users32
+                        objRibbonItem.ScreenTip = "User Report"
+                        objRibbonItem.SuperTip = "Report on Janice uisers/employees"
+                        objRibbonItem.Tag = "JAN_USR"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "WIP Report"
-                        gobjRibbonItem.Image = My.Resources.bulldozer32
-                        gobjRibbonItem.ScreenTip = "WIP Report"
-                        gobjRibbonItem.SuperTip = "WIP Report - same as in Janice"
-                        gobjRibbonItem.Tag = "JAN_WIP"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "WIP Report"
+                        objRibbonItem.Image = My.Resources.bulldozer32
+                        objRibbonItem.ScreenTip = "WIP Report"
+                        objRibbonItem.SuperTip = "WIP Report - same as in Janice"
+                        objRibbonItem.Tag = "JAN_WIP"
+                        ddJanice.Items.Add(objRibbonItem)
 
-                        gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                        gobjRibbonItem.Label = "Work Done Report"
-                        gobjRibbonItem.Image = My.Resources.checks32
-                        gobjRibbonItem.ScreenTip = "Work Done Report"
-                        gobjRibbonItem.SuperTip = "Create a report of the work planned for, and completed in, a selected date range."
-                        gobjRibbonItem.Tag = "JAN_WDR"
-                        ddJanice.Items.Add(gobjRibbonItem)
+                        objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                        objRibbonItem.Label = "Work Done Report"
+                        objRibbonItem.Image = My.Resources.checks32
+                        objRibbonItem.ScreenTip = "Work Done Report"
+                        objRibbonItem.SuperTip = "Create a report of the work planned for, and completed in, a selected date range."
+                        objRibbonItem.Tag = "JAN_WDR"
+                        ddJanice.Items.Add(objRibbonItem)
 
                         ' The Report Wizard uses the same role gate as the Log and Magic Numbers
                         ' reports.
-                        If gblnJaniceRelatedUser Then
-                            gobjRibbonItem = Me.Factory.CreateRibbonDropDownItem
-                            gobjRibbonItem.Label = "Report Wizard"
-                            gobjRibbonItem.Image = My.Resources.astrologer32
-                            gobjRibbonItem.ScreenTip = "Report Wizard"
-                            gobjRibbonItem.SuperTip = "Report Wizard. PLease see instructions in Janice 2"
-                            gobjRibbonItem.Tag = "JAN_WIZ"
-                            ddJanice.Items.Add(gobjRibbonItem)
+                        If blnJaniceRelatedUser Then
+                            objRibbonItem = Me.Factory.CreateRibbonDropDownItem
+                            objRibbonItem.Label = "Report Wizard"
+                            objRibbonItem.Image = My.Resources.astrologer32
+                            objRibbonItem.ScreenTip = "Report Wizard"
+                            objRibbonItem.SuperTip = "Report Wizard. PLease see instructions in Janice 2"
+                            objRibbonItem.Tag = "JAN_WIZ"
+                            ddJanice.Items.Add(objRibbonItem)
                         End If
 
                     Catch ex As Exception
-                        MessageBox.Show("An error occurred building the Janice menu:" & vbNewLine & ex.Message, gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show("An error occurred building the Janice menu:" & vbNewLine & ex.Message, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                     End Try
 

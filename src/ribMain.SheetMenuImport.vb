@@ -25,7 +25,7 @@ Partial Public Class ribMain
                 lnHeadingRow = .CustomDocumentProperties("HeadingRow").Value
                 lcUsing = .CustomDocumentProperties("Using").Value
             Catch ex As Exception
-                MessageBox.Show("Sorry, an error occurred getting the necessary settings to manage the update:" + vbCrLf + ex.Message, clsGlobals.gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show("Sorry, an error occurred getting the necessary settings to manage the update:" + vbCrLf + ex.Message, clsGlobals.gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
             End Try
         End With
@@ -66,18 +66,18 @@ Partial Public Class ribMain
                     End With
                     ' Each branch builds its own host wrapper bound to the running Excel instance
                     ' and its session, with unlocking requested.
-                    Dim goHostApp As New clsExcelApp
-                    goHostApp.HostApp = Globals.ThisAddIn.Application
-                    goHostApp.UseHostSession()
+                    Dim objHostApp As New clsExcelApp
+                    objHostApp.HostApp = Globals.ThisAddIn.Application
+                    objHostApp.UseHostSession()
                     Dim loCriterias As New clsFenbeNixDmActionCriteria
                     loCriterias.NeedsUnlock = True
                     loCriterias.Ledger = lcLedger
                     loCriterias.Account = lcAccount
-                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, goHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
+                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, objHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
                     If Not loDmAction.ImportAccountsOrAccountItems(lcStoryCode, lnHeadingRow, lcModule, lcUsing) Then
                     End If
                     ' This only drops the local reference to the wrapper.
-                    goHostApp = Nothing
+                    objHostApp = Nothing
                 Case "STD_IMP_ACN"
                     Dim lcLedger As String = ""
                     Dim lcAccount As String = ""
@@ -91,65 +91,65 @@ Partial Public Class ribMain
                         Catch ex As Exception
                         End Try
                     End With
-                    Dim goHostApp As New clsExcelApp
-                    goHostApp.HostApp = Globals.ThisAddIn.Application
-                    goHostApp.UseHostSession()
+                    Dim objHostApp As New clsExcelApp
+                    objHostApp.HostApp = Globals.ThisAddIn.Application
+                    objHostApp.UseHostSession()
                     Dim loCriterias As New clsFenbeNixDmActionCriteria
                     loCriterias.NeedsUnlock = True
                     loCriterias.Ledger = lcLedger
                     loCriterias.Account = lcAccount
-                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, goHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
+                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, objHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
                     If Not loDmAction.ImportContacts(lcStoryCode, lnHeadingRow, lcUsing) Then
                     End If
-                    goHostApp = Nothing
+                    objHostApp = Nothing
                 Case "STD_IMP_IGP"
-                    Dim goHostApp As New clsExcelApp
-                    goHostApp.HostApp = Globals.ThisAddIn.Application
-                    goHostApp.UseHostSession()
+                    Dim objHostApp As New clsExcelApp
+                    objHostApp.HostApp = Globals.ThisAddIn.Application
+                    objHostApp.UseHostSession()
                     Dim loCriterias As New clsFenbeNixDmActionCriteria
                     loCriterias.NeedsUnlock = True
-                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, goHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
+                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, objHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
                     loDmAction.ImportItemGroups(lcStoryCode, lnHeadingRow, lcUsing)
-                    goHostApp = Nothing
+                    objHostApp = Nothing
                 Case "STD_IMP_ITM"
-                    Dim goHostApp As New clsExcelApp
-                    goHostApp.HostApp = Globals.ThisAddIn.Application
-                    goHostApp.UseHostSession()
+                    Dim objHostApp As New clsExcelApp
+                    objHostApp.HostApp = Globals.ThisAddIn.Application
+                    objHostApp.UseHostSession()
                     Dim loCriterias As New clsFenbeNixDmActionCriteria
                     loCriterias.NeedsUnlock = True
-                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, goHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
+                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, objHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
                     ' Item imports receive no Using value, unlike the other kinds.
                     loDmAction.ImportItems(lcStoryCode, lnHeadingRow)
-                    goHostApp = Nothing
+                    objHostApp = Nothing
                 Case "STD_IMP_LOX"
                     With Globals.ThisAddIn.Application.ActiveWorkbook
                         ' Unlike Ledger and Account, Recycling is read without a Try, so a missing
                         ' property raises out of this handler.
                         lcRecycling = .CustomDocumentProperties("Recycling").Value
                     End With
-                    Dim goHostApp As New clsExcelApp
-                    goHostApp.HostApp = Globals.ThisAddIn.Application
-                    goHostApp.UseHostSession()
+                    Dim objHostApp As New clsExcelApp
+                    objHostApp.HostApp = Globals.ThisAddIn.Application
+                    objHostApp.UseHostSession()
                     Dim loCriterias As New clsFenbeNixDmActionCriteria
                     loCriterias.NeedsUnlock = True
-                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, goHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
+                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, objHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
                     ' Recycling is on only for exactly "Y"; any other value, including "y", means
                     ' off.
                     loDmAction.ImportLocations(lcStoryCode, lnHeadingRow, lcUsing, lcRecycling = "Y")
-                    goHostApp = Nothing
+                    objHostApp = Nothing
                 Case "STD_IMP_PLM"
                     With Globals.ThisAddIn.Application.ActiveWorkbook
                         lnFXRate = Convert.ToDouble(.CustomDocumentProperties("FXRate").Value)
                         llIncludeDescriptions = Convert.ToBoolean(.CustomDocumentProperties("UseDescriptions").Value)
                     End With
-                    Dim goHostApp As New clsExcelApp
-                    goHostApp.HostApp = Globals.ThisAddIn.Application
-                    goHostApp.UseHostSession()
+                    Dim objHostApp As New clsExcelApp
+                    objHostApp.HostApp = Globals.ThisAddIn.Application
+                    objHostApp.UseHostSession()
                     Dim loCriterias As New clsFenbeNixDmActionCriteria
                     loCriterias.NeedsUnlock = True
-                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, goHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
+                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, objHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
                     loDmAction.ImportPriceListItems(lcStoryCode, lnHeadingRow, lnFXRate, llIncludeDescriptions)
-                    goHostApp = Nothing
+                    objHostApp = Nothing
                 Case "STD_IMP_REF"
                     With Globals.ThisAddIn.Application.ActiveWorkbook
                         ' Templates and ReportFormat are both required here and are read without a
@@ -157,17 +157,17 @@ Partial Public Class ribMain
                         lcTemplates = .CustomDocumentProperties("Templates").Value
                         lcReportFormat = .CustomDocumentProperties("ReportFormat").Value
                     End With
-                    Dim goHostApp As New clsExcelApp
-                    goHostApp.HostApp = Globals.ThisAddIn.Application
-                    goHostApp.UseHostSession()
+                    Dim objHostApp As New clsExcelApp
+                    objHostApp.HostApp = Globals.ThisAddIn.Application
+                    objHostApp.UseHostSession()
                     Dim loCriterias As New clsFenbeNixDmActionCriteria
                     loCriterias.NeedsUnlock = True
-                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, goHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
+                    Dim loDmAction As New clsFenbeNixDmAction(clsGlobals.gdl, objHostApp, loCriterias, clsFenbeNixCommonGlobals.gcDMRO.MyEmailAddress)
                     loDmAction.ImportReferenceLookups(lcStoryCode, lnHeadingRow, lcUsing, lcReportFormat, lcTemplates)
-                    goHostApp = Nothing
+                    objHostApp = Nothing
                 Case Else
                     ' An empty or unrecognised ReportCode ends here, and nothing is imported.
-                    MessageBox.Show("Sorry, can't identify the kind of import to perform!", clsGlobals.gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    MessageBox.Show("Sorry, can't identify the kind of import to perform!", clsGlobals.gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Sub
             End Select
         End With

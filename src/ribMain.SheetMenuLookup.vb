@@ -41,7 +41,7 @@ Partial Public Class ribMain
 			rowHeading = wbCurrent.CustomDocumentProperties("HeadingRow").value
 			sUsing = wbCurrent.CustomDocumentProperties("Using").value
 		Catch ex As Exception
-			MessageBox.Show("Sorry, an error occurred getting the necessary settings to manage the update:" & vbNewLine & ex.Message, clsGlobals.gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+			MessageBox.Show("Sorry, an error occurred getting the necessary settings to manage the update:" & vbNewLine & ex.Message, clsGlobals.gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 			Return
 		End Try
 
@@ -208,7 +208,7 @@ Partial Public Class ribMain
 					ElseIf iRefFromHeading > 0 Then
 						sThisFieldHeading = "reference_" & iRefFromHeading.ToString
 					Else
-						MessageBox.Show("Sorry, can't identify the kind of lookup to do!", clsGlobals.gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+						MessageBox.Show("Sorry, can't identify the kind of lookup to do!", clsGlobals.gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 						Return
 					End If
 

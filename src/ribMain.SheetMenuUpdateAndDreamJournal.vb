@@ -41,7 +41,7 @@ Partial Public Class ribMain
         Catch ex As Exception
             MessageBox.Show("Sorry, an error occurred getting the necessary " &
                             "settings to manage the update:" & vbNewLine &
-                            ex.Message, gdl.AppAndVersion(2),
+                            ex.Message, gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App),
                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Return
         End Try
@@ -194,7 +194,7 @@ Partial Public Class ribMain
                     ' module, but uses the STD_UPD_WDI code and criteria from the form.
                     If blnAmend Then
                         pctlParams = New clsFenbeNixDmControlParameters(gdl, gcDMRO,
-                                                                   gstrSystemKeys(4),
+                                                                   gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM),
                                                                    gcDMRO.MyEmailAddress,
                                                                    gcSS.DreamIsPSF, Globals.ThisAddIn.Application)
                         pacrActionCriteria = clsFenbeNixDmShowForms.ShowForm_STD_UPD_WDI(pctlParams)
@@ -269,7 +269,7 @@ Partial Public Class ribMain
                 End If
                 excapp = Nothing
             Case "STD_SRU_UTL", "STD_SRU_UTL_SB"
-                pctlParams = New clsFenbeNixDmControlParameters(gdl, gcDMRO, gstrSystemKeys(4), gcDMRO.MyEmailAddress, _
+                pctlParams = New clsFenbeNixDmControlParameters(gdl, gcDMRO, gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress, _
                                                            gcSS.DreamIsPSF, Globals.ThisAddIn.Application)
                 ' If the form returns Nothing, the update is skipped entirely and no Excel session
                 ' is created.
@@ -290,7 +290,7 @@ Partial Public Class ribMain
                 pacrActionCriteria = Nothing
             ' Any code not listed above ends here without writing anything back.
             Case Else
-                MessageBox.Show("Sorry, can't identify the kind of update to perform!", gdl.AppAndVersion(2), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show("Sorry, can't identify the kind of update to perform!", gdl.AppAndVersion(clsDatalayer.eAppAndVersion.App), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
 
         End Select
@@ -310,9 +310,9 @@ Partial Public Class ribMain
         Dim blnResult As Boolean
 
         ' The tab is captured before the form runs, so the same tab is activated afterwards.
-        mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+        mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
 
-        pctlParams = New clsFenbeNixDmControlParameters(gdl, gcDMRO, gstrSystemKeys(4), gcDMRO.MyEmailAddress, _
+        pctlParams = New clsFenbeNixDmControlParameters(gdl, gcDMRO, gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress, _
                                                    gcSS.DreamIsPSF, Globals.ThisAddIn.Application)
         blnResult = clsFenbeNixDmMenus.Show_FIN_JNL_STD(pctlParams)
 

@@ -27,7 +27,7 @@ Partial Public Class ribMain
     ''' item can be picked again. A tag with no matching case leaves blnOK False, so only that reset
     ''' happens.
     ''' </summary>
-    Private Sub dUtilitiesSysAdmin_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddUtilitiesSysAdmin.SelectionChanged
+    Private Sub ddUtilitiesSysAdmin_SelectionChanged(sender As Object, e As RibbonControlEventArgs) Handles ddUtilitiesSysAdmin.SelectionChanged
         'DESCRIPTION:   Executes a menu item (via drop down), usually a form.
         '***************************************************************************************************
 
@@ -39,9 +39,7 @@ Partial Public Class ribMain
         'Setup tabToActivate
         'Go to the Tools tab
         If ddUtilitiesSysAdmin.SelectedItemIndex = 0 Then Exit Sub
-        ' Tabs is indexed from zero, so this picks the second tab of ribMain. Reordering the tabs
-        ' changes which one is activated after a successful choice.
-        mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+        mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
 
         'Setup Control Params
         Dim pclsParam As New clsFenbeNixDmControlParameters(gdl, gcDMRO,
@@ -227,7 +225,7 @@ Partial Public Class ribMain
         Dim blnOK As Boolean
 
         If ddUtilitiesSupport.SelectedItemIndex = 0 Then Exit Sub
-        mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+        mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
 
         Dim pclsParam As New clsFenbeNixDmControlParameters(gdl, gcDMRO,
                                                        gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress,
@@ -293,7 +291,7 @@ Partial Public Class ribMain
         'Setup tabToActivate
         'Go to the Tools tab
         If ddUtilitiesData.SelectedItemIndex = 0 Then Exit Sub
-        mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+        mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
 
         Dim pclsParam As New clsFenbeNixDmControlParameters(gdl, gcDMRO,
                                                        gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress,
@@ -508,7 +506,7 @@ Partial Public Class ribMain
         'Setup tabToActivate
         'Go to the Tools tab
         If ddOperations.SelectedItemIndex = 0 Then Exit Sub
-        mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+        mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
 
         Dim pclsParam As New clsFenbeNixDmControlParameters(gdl, gcDMRO,
                                                        gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress,
@@ -576,7 +574,7 @@ Partial Public Class ribMain
         'Setup tabToActivate
         'Go to the Tools tab
         If ddAnalysis.SelectedItemIndex = 0 Then Exit Sub
-        mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+        mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
 
         Dim pclsParam As New clsFenbeNixDmControlParameters(gdl, gcDMRO,
                                                        gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress,
@@ -633,7 +631,7 @@ Partial Public Class ribMain
         'Setup tabToActivate
         'Go to the Tools tab
         If ddItems.SelectedItemIndex = 0 Then Exit Sub
-        mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+        mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
 
         Dim pclsParam As New clsFenbeNixDmControlParameters(gdl, gcDMRO,
                                                        gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress,
@@ -686,7 +684,7 @@ Partial Public Class ribMain
         'Setup tabToActivate
         'Go to the Tools tab
         If ddStock.SelectedItemIndex = 0 Then Exit Sub
-        mtabToActivate = Globals.Ribbons.ribMain.Tabs(1)
+        mtabToActivate = Globals.Ribbons.ribMain.tabDataMining
 
         Dim pclsParam As New clsFenbeNixDmControlParameters(gdl, gcDMRO,
                                                        gstrSystemKeys(clsCommonDataMiningModule.DataMiningModule.eDM), gcDMRO.MyEmailAddress,
